@@ -1,0 +1,100 @@
+using BICoreModels.Interfaces;
+using ORMModels.DomainModels;
+
+namespace ORMModels.ServiceModels
+{
+    /// <summary>
+    /// Reply for where clause validation, with a call flag and a separate validation flag.
+    /// </summary>
+    public class ValidateOlapDataSourceWhereClauseResponse
+    {
+
+        bool _validateOlapDataSourceWhereClauseResultField;
+
+        bool _validationResultField;
+
+        string _sqlStatementErrorMessageField;
+
+
+        BICoreModels.Interfaces.IDrataliaTraceEvent _eventEntityField;
+
+
+
+        public ValidateOlapDataSourceWhereClauseResponse()
+        {
+        }
+
+        /// <summary>
+        /// The message may be null when there is no error text.
+        /// </summary>
+        public ValidateOlapDataSourceWhereClauseResponse(bool validateOlapDataSourceWhereClauseResult
+            ,bool validationResult
+            , string sqlStatementErrorMessage
+            , BICoreModels.Interfaces.IDrataliaTraceEvent eventEntity)
+        {
+            this.ValidateOlapDataSourceWhereClauseResult = validateOlapDataSourceWhereClauseResult; 
+            this.ValidationResult = validationResult; 
+            this.SQLStatementErrorMessage = sqlStatementErrorMessage;
+            this.EventEntity = eventEntity;
+
+        }
+
+        /// <summary>
+        /// Call outcome, kept apart from ValidationResult.
+        /// </summary>
+        public bool ValidateOlapDataSourceWhereClauseResult
+        {
+            get
+            {
+                return this._validateOlapDataSourceWhereClauseResultField;
+            }
+            set
+            {
+                this._validateOlapDataSourceWhereClauseResultField = value;
+            }
+        }
+
+        
+        /// <summary>
+        /// Validation outcome; false by default.
+        /// </summary>
+        public bool ValidationResult
+        {
+            get
+            {
+                return this._validationResultField;
+            }
+            set
+            {
+                this._validationResultField = value;
+            }
+        }
+      
+        /// <summary>
+        /// SQL error text for a failed check; null unless set.
+        /// </summary>
+        public string SQLStatementErrorMessage
+        {
+            get
+            {
+                return this._sqlStatementErrorMessageField;
+            }
+            set
+            {
+                this._sqlStatementErrorMessageField = value;
+            }
+        }
+        
+        public BICoreModels.Interfaces.IDrataliaTraceEvent EventEntity
+        {
+            get
+            {
+                return this._eventEntityField;
+            }
+            set
+            {
+                this._eventEntityField = value;
+            }
+        }
+    }
+}

@@ -1,0 +1,11 @@
+using System.ComponentModel;
+
+namespace Dratalia.DBProviders.Abstractions;
+
+public enum CDataAzureDevOpsSchema
+{
+    [Description("REST")]
+    REST,
+    [Description("Analytics")]
+    Analytics
+}

@@ -1,0 +1,7 @@
+namespace Dratalia.DBProviders.Abstractions;
+public enum CDataCSVFormat
+{
+    CsvDelimited,
+    TabDelimited,
+    Custom
+}

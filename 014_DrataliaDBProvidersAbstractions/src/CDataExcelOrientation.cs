@@ -1,0 +1,6 @@
+namespace Dratalia.DBProviders.Abstractions;
+public enum CDataExcelOrientation
+{
+    Vertical,
+    Horizontal
+}

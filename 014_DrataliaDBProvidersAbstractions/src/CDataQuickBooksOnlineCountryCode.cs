@@ -1,0 +1,9 @@
+namespace Dratalia.DBProviders.Abstractions;
+public enum CDataQuickBooksOnlineCountryCode
+{
+    US,
+    AU,
+    CA,
+    IN,
+    UK
+}

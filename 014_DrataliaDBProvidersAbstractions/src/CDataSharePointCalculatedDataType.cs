@@ -1,0 +1,11 @@
+namespace Dratalia.DBProviders.Abstractions;
+public enum CDataSharePointCalculatedDataType
+{
+    DEFAULT,
+    STRING,
+    BOOLEAN,
+    DATE,
+    DATETIME,
+    DOUBLE,
+    INT
+}

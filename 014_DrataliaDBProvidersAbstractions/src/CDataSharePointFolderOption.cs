@@ -1,0 +1,8 @@
+namespace Dratalia.DBProviders.Abstractions;
+public enum CDataSharePointFolderOption
+{
+    RecursiveAll,
+    FilesOnly,
+    FilesAndfolders,
+    Recursive
+}

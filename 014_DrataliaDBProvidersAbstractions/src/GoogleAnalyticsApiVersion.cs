@@ -1,0 +1,11 @@
+namespace Dratalia.DBProviders.Abstractions
+{
+    /// <summary>
+    /// Selects which version of the Google Analytics API the connector calls.
+    /// </summary>
+    public enum GoogleAnalyticsApiVersion
+    {
+        V3,
+        V4
+    }
+}

@@ -1,0 +1,5 @@
+namespace Dratalia.DBProviders.Abstractions;
+public class ReservedWord
+{
+    public string Word { get; set; }
+}

@@ -1,0 +1,6 @@
+namespace Dratalia.DBProviders.Abstractions;
+public class SqlAlias
+{
+    public bool SupportsAlias { get; set; }
+    public AliasPrefix Prefix { get; set; }
+}

@@ -1,0 +1,7 @@
+namespace Dratalia.Interfaces
+{
+    public interface ILocalDirectoriesManager
+    {
+        string MyDocumentsDirectory();
+    }
+}

@@ -1,0 +1,7 @@
+namespace Dratalia.Interfaces
+{
+    public interface IStateManager
+    {
+        IServiceManager ServiceManager { get; set; }
+    }
+}

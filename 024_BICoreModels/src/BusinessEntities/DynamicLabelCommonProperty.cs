@@ -1,0 +1,8 @@
+namespace BICoreModels.BusinessEntities
+{
+    public class DynamicLabelCommonProperty
+    {
+        public bool FitToContainer { get; set; }
+        public bool ReverseData { get; set; }
+    }
+}

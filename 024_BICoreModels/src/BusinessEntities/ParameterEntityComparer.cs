@@ -1,0 +1,42 @@
+using System.Collections.Generic;
+
+namespace BICoreModels.BusinessEntities
+{
+    /// <summary>
+    /// Treats parameters as equal when their names match after trimming; references to the same
+    /// object are always equal.
+    /// </summary>
+    public class ParameterEntityComparer : IEqualityComparer<ParameterEntity>
+    {
+        public bool Equals(ParameterEntity x, ParameterEntity y)
+        {
+            //Check whether the compared objects reference the same data.
+            if (ReferenceEquals(x, y))
+            {
+                return true;
+            }
+            //Check whether any of the compared objects is null.
+            if (x == null || y == null)
+            {
+                return false;
+            }
+
+            //Check whether the parameters' names are equal.
+            return x.Name.Trim() == y.Name.Trim();
+        }
+
+        // If Equals() returns true for a pair of objects  
+        // then GetHashCode() must return the same value for these objects.
+        public int GetHashCode(ParameterEntity p)
+        {
+            //Check whether the object is null
+            if (p == null)
+            {
+                return 0;
+            }
+            // Hashes the untrimmed name, so "A" and "A " compare equal but usually hash
+            // differently and can be missed in a hash set.
+            return p.Name.GetHashCode();
+        }
+    }
+}

@@ -1,0 +1,12 @@
+using System.ComponentModel.DataAnnotations;
+
+namespace BICoreModels.BusinessEntities
+{
+    public class UpdateFeatureEntity
+    {
+        public UpdateFeatureEntity()
+        {
+
+        }
+    }
+}

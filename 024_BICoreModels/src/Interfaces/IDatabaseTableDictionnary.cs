@@ -1,0 +1,22 @@
+namespace BICoreModels.Interfaces
+{
+    using System;
+
+    /// <summary>
+    /// Interface that define a table description dictionnary object for a datasource 
+    /// </summary>
+    public interface IDatabaseTableDictionnary : IEntity, ICloneable
+    {
+        public string Server { get; set; }
+
+        public string Database { get; set; }
+
+        public string Schema { get; set; }
+
+        public string Table { get; set; }
+
+        public string Lang { get; set; }
+
+        public string TableDescription { get; set; }
+    }
+}

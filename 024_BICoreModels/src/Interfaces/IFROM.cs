@@ -1,0 +1,12 @@
+namespace BICoreModels.Interfaces
+{
+    using BICoreModels.BusinessEntities.SelectBuilder;
+
+    public interface IFROM : IStatement
+    {
+        /// <summary>
+        /// Factory so each FROM clause builds table sources of its own implementation type.
+        /// </summary>
+        ITable_source CreateTable_source();
+    }
+}

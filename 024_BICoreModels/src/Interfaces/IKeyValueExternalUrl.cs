@@ -1,0 +1,14 @@
+namespace BICoreModels.Interfaces
+{
+    using BICoreModels.HelperMethods;
+
+    public interface IKeyValueExternalUrl
+    {
+        /// <summary>
+        /// Key and URL text exposed as a pair for COM callers.
+        /// </summary>
+        public string Key { get; }
+
+        public string Value { get; }
+    }
+}

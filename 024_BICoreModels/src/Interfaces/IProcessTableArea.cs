@@ -1,0 +1,9 @@
+namespace BICoreModels.Interfaces
+{
+    public interface IProcessTableArea
+    {
+        int Height { get; set; }
+
+        int Width { get; set; }
+    }
+}

@@ -1,0 +1,11 @@
+namespace BICoreModels
+{
+    public enum LocationType
+    {
+        /// <summary>
+        /// File transfer protocol used for a location.
+        /// </summary>
+        FTP,
+        SFTP
+    }
+}

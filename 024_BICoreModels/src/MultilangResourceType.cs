@@ -1,0 +1,78 @@
+namespace BICoreModels
+{
+    public enum MultilangResourceType
+    {
+        /// <summary>
+        /// None is the default; names are abbreviated resource keys and may be persisted, so order
+        /// must not change.
+        /// </summary>
+        None,
+        Proc,
+        ProcFold,
+        ProcVar,
+        ProcSPage,
+        ProcTrig,
+        ProcALink,
+        FieldGroup,
+        FieldColum,
+        FieldDimen,
+        FieldDefn,
+        View,
+        ViewName,
+        ViewFold,
+        ViewSetupH,
+        ViewSetupF,
+        Dash,
+        DashFold,
+        GlobalVar,
+        DistDesc,
+        DistSubj,
+        DistBody,
+        DistConNam,
+        DistCovPg,
+        CentralPt,
+        GlobALink,
+        GlobParam,
+        GenRoleNam,
+        GenRoleDsc,
+        /// <summary>
+        /// Positional values: inserting a member here shifts every later number.
+        /// </summary>
+        GroupName,
+        GroupDesc,
+        ProRoleNam,
+        ProRoleDsc,
+        UserDesc,
+        UserTitle,
+        DMSubGrp,
+        RepTreeItm,
+        InfoPScrpt,
+        ProduceDoc,
+        RptTitle,
+        RptCCField,
+        RptTitleSC,
+        InfoPSCtrl,
+        DashTxtPan,
+        DashDocFil,
+        GlobSPage,
+        ProcParam,
+        ColHedView,
+        ColGrpView,
+        ChrtSpcTtl,
+        ChTlCusTtl,
+        ChXAxisTtl,
+        ChYAxisTtl,
+        ChSeriesNm,
+        ChAxYAxNm,
+        ChAxYAxTtl,
+        DshFiltDsc,
+        WSGrpHdLbl,
+        WbItem,
+        DistView,
+        WbDDPrDesc,
+        DistAddin,
+        ExternLoc,
+        DashTtlCmp,
+        DashSTtlCp
+    }
+}

@@ -1,0 +1,12 @@
+namespace BICoreModels
+{
+    public enum OlapLogMessageType
+    {
+        /// <summary>
+        /// Severity of an OLAP log entry.
+        /// </summary>
+        Information,
+        Warning,
+        Error
+    }
+}

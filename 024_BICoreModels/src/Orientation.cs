@@ -1,0 +1,11 @@
+namespace BICoreModels
+{
+    public enum Orientation
+    {
+        /// <summary>
+        /// Page orientation for output.
+        /// </summary>
+        Portrait,
+        Landscape
+    }
+}

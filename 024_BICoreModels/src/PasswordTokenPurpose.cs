@@ -1,0 +1,11 @@
+namespace BICoreModels
+{
+    public enum PasswordTokenPurpose
+    {
+        /// <summary>
+        /// Why a password token was issued.
+        /// </summary>
+        CreateUser,
+        ResetPassword
+    }
+}

@@ -1,0 +1,12 @@
+namespace BICoreModels
+{
+    public enum PivotNodeTypeEnum
+    {
+        /// <summary>
+        /// Default is zero.
+        /// </summary>
+        Default,
+        NonMeasureWithSubTotal,
+        Measure
+    }
+}

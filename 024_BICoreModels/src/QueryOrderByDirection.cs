@@ -1,0 +1,11 @@
+namespace BICoreModels
+{
+    public enum QueryOrderByDirection
+    {
+        /// <summary>
+        /// Ascending is zero, the default direction.
+        /// </summary>
+        Ascending,
+        Descending
+    }
+}

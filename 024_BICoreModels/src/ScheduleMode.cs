@@ -1,0 +1,11 @@
+namespace BICoreModels
+{
+    public enum ScheduleMode
+    {
+        /// <summary>
+        /// Schedule is zero, the default mode.
+        /// </summary>
+        Schedule,
+        Subscribe
+    }
+}

@@ -1,0 +1,11 @@
+namespace BICoreModels
+{
+    public enum SearchStrategy
+    {
+        /// <summary>
+        /// Direction of a search.
+        /// </summary>
+        FindPrevious,
+        FindNext
+    }
+}

@@ -1,0 +1,14 @@
+namespace BICoreModels
+{
+    public enum SliceEnvironmentStatus
+    {
+        /// <summary>
+        /// Running is zero, so an unset status reads as Running.
+        /// </summary>
+        Running,
+        DoneSuccessfully,
+        DoneWithErrors,
+        Aborted,
+        NotRunning
+    }
+}

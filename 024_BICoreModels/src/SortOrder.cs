@@ -1,0 +1,12 @@
+namespace BICoreModels
+{
+    public enum SortOrder
+    {
+        /// <summary>
+        /// NONE is zero, meaning unsorted.
+        /// </summary>
+        NONE,
+        ASC,
+        DESC
+    }
+}

@@ -1,0 +1,11 @@
+namespace BICoreModels
+{
+    public enum TreeTraversalDirection
+    {
+        /// <summary>
+        /// Order nodes are visited in, by level.
+        /// </summary>
+        TopDown,
+        BottomUp
+    }
+}

@@ -1,0 +1,11 @@
+namespace BICoreModels
+{
+    public enum TreeTraversalType
+    {
+        /// <summary>
+        /// Tree traversal strategy.
+        /// </summary>
+        DepthFirst,
+        BreadthFirst
+    }
+}

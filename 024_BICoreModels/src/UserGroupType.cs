@@ -1,0 +1,11 @@
+namespace BICoreModels
+{
+    public enum UserGroupType
+    {
+        /// <summary>
+        /// Whether an entry is a user or a group.
+        /// </summary>
+        User,
+        Group
+    }
+}

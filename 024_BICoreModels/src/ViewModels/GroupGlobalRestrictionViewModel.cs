@@ -1,0 +1,7 @@
+namespace BICoreModels.ViewModels
+{
+    public class GroupGlobalRestrictionViewModel : GlobalRestrictionViewModel
+    {
+        public string GroupID { get; set; }
+    }
+}

@@ -1,0 +1,7 @@
+namespace BICoreModels.ViewModels
+{
+    public class GroupProcessRestrictionViewModel : ProcessRestrictionViewModel
+    {
+        public string GroupID { get; set; }
+    }
+}

@@ -1,0 +1,6 @@
+namespace BICoreModels.ViewModels
+{
+    public class ProcessRoleViewModel : RoleViewModel
+    {
+    }
+}

@@ -1,0 +1,11 @@
+namespace BICoreModels.ViewModels
+{
+    public class RestrictionsTabGroupViewModel
+    {
+        public string GroupID { get; set; }
+
+        public string Name { get; set; }
+
+        public string Description { get; set; }
+    }
+}

@@ -1,0 +1,7 @@
+namespace BICoreModels.ViewModels
+{
+    public class UserGlobalRestrictionViewModel : GlobalRestrictionViewModel
+    {
+        public string UserID { get; set; }
+    }
+}
