@@ -5,7 +5,6 @@ using Microsoft.Extensions.Logging;
 
 using Newtonsoft.Json;
 
-using Dratalia.Utils.Serialization;
 using System.Diagnostics.CodeAnalysis;
 
 namespace Shared.Objects
