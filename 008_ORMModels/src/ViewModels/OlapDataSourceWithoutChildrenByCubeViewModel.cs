@@ -1,5 +1,4 @@
 using System.Collections.Generic;
-using BICoreModels.Core;
 using ORMModels.DomainModels;
 
 namespace ORMModels.ViewModels

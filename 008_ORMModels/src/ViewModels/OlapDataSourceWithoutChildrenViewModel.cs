@@ -1,7 +1,6 @@
 using System;
 using System.Collections.Generic;
 using ORMModels.DomainModels;
-using BICoreModels.Core;
 using BICoreModels.Views;
 
 namespace ORMModels.ViewModels

@@ -80,8 +80,8 @@ namespace SAML2ServiceHelper
             var _saml2Srv = GetSamlConfiguration(saml2RequestParameters.TodentityDefault());
             // The flow id travels in RelayState as "state", so the response can be matched to its
             // flow.
-            var binding = new Saml2RedirectBinding()
-                .SetRelayStateQuery(new Dictionary<string, string> {
+            var binding = new Saml2RedirectBinding();
+            binding.SetRelayStateQuery(new Dictionary<string, string> {
                 { "state", request.FlowId }
             });
 

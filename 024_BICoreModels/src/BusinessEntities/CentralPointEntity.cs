@@ -1,4 +1,3 @@
-using Shared.Helpers;
 using Shared.Objects;
 using System;
 using System.Collections.Generic;

@@ -1,8 +1,6 @@
 using System.ComponentModel.DataAnnotations.Schema;
 using BICoreModels.Enums;
-using BICoreModels.ExpressionEvaluator;
 using BICoreModels.Interfaces;
-using Extensions.Extensions;
 
 namespace BICoreModels.BusinessEntities
 {

@@ -1,5 +1,4 @@
 using System.Collections.Generic;
-using BICoreModels.BusinessEntities.Enums;
 
 namespace BICoreModels.BusinessEntities
 {

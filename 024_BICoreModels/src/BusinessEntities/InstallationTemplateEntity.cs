@@ -1,4 +1,3 @@
-using BICoreModels.BusinessEntities.Enums;
 using System;
 using System.Collections.Generic;
 using System.Linq;

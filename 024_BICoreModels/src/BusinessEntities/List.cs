@@ -70,6 +70,11 @@ namespace BICoreModels.BusinessEntities
             return this._list.IndexOf(item);
         }
 
+        public void CopyTo(T[] array, int arrayIndex)
+        {
+            this._list.CopyTo(array, arrayIndex);
+        }
+
         public void Insert(int index, T item)
         {
             this._list.Insert(index, item);

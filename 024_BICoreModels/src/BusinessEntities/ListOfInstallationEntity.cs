@@ -1,4 +1,3 @@
-using BICoreModels.BusinessEntities.Enums;
 using System.Collections.Generic;
 using Newtonsoft;
 

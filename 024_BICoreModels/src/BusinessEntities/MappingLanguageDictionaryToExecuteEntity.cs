@@ -1,5 +1,4 @@
 using BICoreModels.BusinessEntities;
-using BICoreModels.Enums.MappingLanguageDictionary;
 using System.Collections.Generic;
 
 namespace BICoreModels.BusinessEntities

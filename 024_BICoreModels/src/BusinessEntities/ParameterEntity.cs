@@ -15,7 +15,7 @@ namespace BICoreModels.BusinessEntities
             ApplinkList = new List<ParameterAppLinkEntity>();
         }
 
-        public ParameterEntity(string name, string description, string promptName, string promptId, JavaScriptType dataType = JavaScriptType.Unknown)
+        public ParameterEntity(string name, string description, string promptName, string promptId, JavaScriptType dataType = JavaScriptType.Unsupported)
         {
             Name = name;
             Description = description;

@@ -1,4 +1,3 @@
-using Shared.Helpers;
 using BICoreModels.Interfaces;
 
 namespace BICoreModels.BusinessEntities

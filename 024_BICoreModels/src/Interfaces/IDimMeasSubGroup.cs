@@ -4,9 +4,6 @@ namespace BICoreModels.Interfaces
     using System.ComponentModel;
     using System.Text.Json.Serialization;
     using Newtonsoft.Json;
-    using BICoreModels.Converters;
-    using BICoreModels.HelperMethods;
-    using BICoreModels.Validators;
     using BICoreModels.BusinessEntities;
 
     /// <summary>

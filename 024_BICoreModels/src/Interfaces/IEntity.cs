@@ -5,9 +5,6 @@ namespace BICoreModels.Interfaces
     using System;
     using System.Text.Json.Serialization;
     using Newtonsoft.Json;
-    using BICoreModels.Converters;
-    using BICoreModels.HelperMethods;
-    using BICoreModels.Validators;
     using BICoreModels.BusinessEntities;
 
     /// <summary>

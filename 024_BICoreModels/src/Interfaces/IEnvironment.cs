@@ -1,7 +1,5 @@
 namespace BICoreModels.Interfaces
 {
-    using BICoreModels.BusinessEntities.Configuration;
-    using BICoreModels.Converters;
     using System.ComponentModel.DataAnnotations;
     using System.Collections.Generic;
     using System.Text.Json.Serialization;

@@ -1,6 +1,5 @@
 namespace BICoreModels.Interfaces
 {
-    using BICoreModels.BusinessEntities.SelectBuilder;
 
     public interface IFROM : IStatement
     {

@@ -1,6 +1,5 @@
 namespace BICoreModels.Interfaces
 {
-    using BICoreModels.BusinessEntities.SelectBuilder;
 
     /// <summary>
     /// All and With hold the optional GROUP BY ALL and WITH modifiers.

@@ -1,6 +1,5 @@
 namespace BICoreModels.Interfaces
 {
-    using BICoreModels.BusinessEntities.SelectBuilder;
 
     /// <summary>
     /// Each join form takes either a table name or a sub-select; a sub-select needs an alias so the

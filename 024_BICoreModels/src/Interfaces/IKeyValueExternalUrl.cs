@@ -1,6 +1,5 @@
 namespace BICoreModels.Interfaces
 {
-    using BICoreModels.HelperMethods;
 
     public interface IKeyValueExternalUrl
     {

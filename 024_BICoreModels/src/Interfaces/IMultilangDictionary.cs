@@ -2,7 +2,6 @@ namespace BICoreModels.Interfaces
 {
     using System;
     using System.Collections.Concurrent;
-    using BICoreModels.HelperMethods;
 
     /// <summary>
     /// Interface that defines a multilang dictionary object

@@ -2,7 +2,6 @@ namespace BICoreModels.Interfaces
 {
     using System;
     using System.Collections.Generic;
-    using BICoreModels.BusinessEntities.Configuration;
 
     /// <summary>
     /// Full report definition: tables, joins, fields, prompts, caching and layout.

@@ -1,7 +1,6 @@
 namespace BICoreModels.Interfaces
 {
     using BICoreModels.BusinessEntities;
-    using BICoreModels.Converters;
     using System.ComponentModel.DataAnnotations;
     using System.ComponentModel;
     using System;

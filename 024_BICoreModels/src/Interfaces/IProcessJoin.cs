@@ -1,7 +1,6 @@
 namespace BICoreModels.Interfaces
 {
     using System.Collections.Generic;
-    using BICoreModels.BusinessEntities.SelectBuilder;
 
     /// <summary>
     /// One join; JoinLines give equal-field conditions and SpecificValues compare a field with

@@ -1,8 +1,5 @@
 namespace BICoreModels.Interfaces
 {
-    using BICoreModels.BusinessEntities.SelectBuilder;
-    using BICoreModels.Converters;
-    using BICoreModels.HelperMethods;
     using System.ComponentModel.DataAnnotations;
     using System.Text.Json.Serialization;
     using Newtonsoft.Json;

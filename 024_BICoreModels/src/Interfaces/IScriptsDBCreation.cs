@@ -1,4 +1,3 @@
-using BICoreModels.ScriptDataBaseEntity;
 using System;
 using System.Collections.Generic;
 

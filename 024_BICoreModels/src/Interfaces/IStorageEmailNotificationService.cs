@@ -1,4 +1,3 @@
-using Shared.Utilities.Interfaces;
 using System.Threading;
 using System.Threading.Tasks;
 

@@ -1,4 +1,3 @@
-using Shared.Objects.DataToTransfer;
 using System;
 using System.Threading.Tasks;
 

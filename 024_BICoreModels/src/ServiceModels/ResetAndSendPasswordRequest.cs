@@ -1,4 +1,3 @@
-using Dratalia.Globals.Language;
 
 namespace BICoreModels.ServiceModels
 {

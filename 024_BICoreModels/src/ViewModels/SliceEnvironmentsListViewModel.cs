@@ -1,4 +1,3 @@
-using BICoreModels.Utilities;
 using System.Collections.Generic;
 using System.ComponentModel.DataAnnotations;
 using System.Security.Cryptography;

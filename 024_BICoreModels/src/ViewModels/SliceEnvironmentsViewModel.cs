@@ -1,4 +1,3 @@
-using BICoreModels.Utilities;
 using System.ComponentModel.DataAnnotations;
 using System.Security.Cryptography;
 using System.Text.Json.Serialization;

@@ -147,7 +147,7 @@ namespace Auth.Services.OAuth
             GuardNotEmpty(requestParameters.RefreshToken,
                           "The refresh token must be specified for an OAuth 2.0 Refresh Token Grant.");
 
-            if (requestParameters.RequestType != RequestTypes.RefreshTokens)
+            if (requestParameters.RequestType != RequestTypes.RefreshToken)
             {
                 throw new ArgumentException(
                     $"Invalid request type for Refresh Token grant: {requestParameters.RequestType}"

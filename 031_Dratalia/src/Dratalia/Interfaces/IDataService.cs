@@ -1,7 +1,5 @@
 using BICoreModels.BusinessEntities;
 using BICoreModels.Interfaces;
-using Dratalia.Common;
-using Dratalia.DataService;
 using Oracle.DataAccess.Client;
 using System;
 using System.Collections.Generic;

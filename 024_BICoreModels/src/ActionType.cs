@@ -1,0 +1,9 @@
+namespace BICoreModels
+{
+    /// <summary>
+    /// What an action does.
+    /// </summary>
+    public enum ActionType
+    {
+    }
+}

@@ -1,0 +1,9 @@
+namespace BICoreModels
+{
+    /// <summary>
+    /// How a data source authenticates.
+    /// </summary>
+    public enum AuthenticationStrategyType
+    {
+    }
+}

@@ -1,0 +1,9 @@
+namespace BICoreModels
+{
+    /// <summary>
+    /// How a background is filled.
+    /// </summary>
+    public enum BackgroundOption
+    {
+    }
+}

@@ -1,0 +1,9 @@
+namespace BICoreModels
+{
+    /// <summary>
+    /// How a text border is drawn.
+    /// </summary>
+    public enum BorderStyle
+    {
+    }
+}

@@ -1,0 +1,9 @@
+namespace BICoreModels.BusinessEntities
+{
+    /// <summary>
+    /// An element that a view section can hold.
+    /// </summary>
+    public interface IViewElement
+    {
+    }
+}

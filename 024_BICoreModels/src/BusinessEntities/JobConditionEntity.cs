@@ -1,0 +1,9 @@
+namespace BICoreModels.BusinessEntities
+{
+    /// <summary>
+    /// A condition that decides whether a job runs.
+    /// </summary>
+    public class JobConditionEntity
+    {
+    }
+}

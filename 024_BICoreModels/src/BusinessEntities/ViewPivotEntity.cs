@@ -1,0 +1,9 @@
+namespace BICoreModels.BusinessEntities
+{
+    /// <summary>
+    /// A pivot of a view on one field.
+    /// </summary>
+    public class ViewPivotEntity
+    {
+    }
+}

@@ -1,0 +1,9 @@
+namespace BICoreModels.BusinessEntities
+{
+    /// <summary>
+    /// A sheet of a view.
+    /// </summary>
+    public class ViewSheetEntity
+    {
+    }
+}

@@ -1,0 +1,10 @@
+namespace BICoreModels
+{
+    /// <summary>
+    /// The shape of a chart legend marker.
+    /// </summary>
+    public enum ChartLegendMarkerShape
+    {
+        Circle
+    }
+}

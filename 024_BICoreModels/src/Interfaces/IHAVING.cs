@@ -1,0 +1,9 @@
+namespace BICoreModels.Interfaces
+{
+    /// <summary>
+    /// The HAVING clause of a SELECT.
+    /// </summary>
+    public interface IHAVING : IStatement
+    {
+    }
+}

@@ -1,0 +1,9 @@
+namespace BICoreModels.Interfaces
+{
+    /// <summary>
+    /// One item of a select list.
+    /// </summary>
+    public interface IItem : IStatement
+    {
+    }
+}

@@ -1,0 +1,9 @@
+namespace BICoreModels.Interfaces
+{
+    /// <summary>
+    /// A pivot definition of a view.
+    /// </summary>
+    public interface IPivotEntity
+    {
+    }
+}

@@ -1,0 +1,9 @@
+namespace BICoreModels.Interfaces
+{
+    /// <summary>
+    /// A table as the database catalog describes it.
+    /// </summary>
+    public interface ISQLInfoTableBase
+    {
+    }
+}
