@@ -1,5 +1,6 @@
 using System;
 using System.Collections.Generic;
+using System.Linq;
 
 namespace Shared.Objects
 {
@@ -25,6 +26,14 @@ namespace Shared.Objects
         var item = list[index];
         action(item, index);
       }
+    }
+
+    /// <summary>
+    /// Lets a null sequence be enumerated as an empty one.
+    /// </summary>
+    public static IEnumerable<T> OrEmptyIfNull<T>(this IEnumerable<T> source)
+    {
+      return source ?? Enumerable.Empty<T>();
     }
   }
 }

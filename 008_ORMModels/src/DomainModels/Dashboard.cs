@@ -33,7 +33,7 @@ namespace ORMModels.DomainModels
         /// A new dashboard uses the Silver theme, and both the filter bar and the filtering panel
         /// start visible.
         /// </summary>
-        private KendoTheme theme = KendoTheme.Silver;
+        private KendoTheme theme = KendoTheme.silver;
         private bool isFilterBarVisible = true;
         /// <summary>
         /// All child collections start empty rather than null, so callers can add items straight

@@ -33,9 +33,9 @@ namespace ORMModels.DomainModels
         /// </summary>
         private DashboardTileTitles _tileTitles = new DashboardTileTitles();
         /// <summary>
-        /// New tiles are Small until TileSize is set.
+        /// New tiles are Tile_24x24 until TileSize is set.
         /// </summary>
-        private DashboardTileSize _tileSize = DashboardTileSize.Small;
+        private DashboardTileSize _tileSize = DashboardTileSize.Tile_24x24;
         private DashboardTileStyle _tileStyles = new DashboardTileStyle();
 
         public DashboardTile()

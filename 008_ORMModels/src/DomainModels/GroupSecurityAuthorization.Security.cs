@@ -177,7 +177,7 @@ namespace ORMModels.DomainModels
             name: "ADMINISTRATION",
             description: "Administration category",
             category: null,
-            permissions:
+            permissions: new PermissionInfo[] {
                                                             ManageSecurity,                                            
                                                             ManageGlobParams,
                                                             ManageGlobVars,
@@ -200,7 +200,7 @@ namespace ORMModels.DomainModels
                                                             ManageAiManagement,
                                                             ManageDatasyncAccess,
                                                             ManageSettings,
-                                                            ManageSmtp
+                                                            ManageSmtp }
         );
 
         /// <summary>
@@ -233,10 +233,10 @@ namespace ORMModels.DomainModels
             name: "COMMAND_CENTER",
             description: "Command Center category",
             category: null,
-            permissions:
+            permissions: new PermissionInfo[] {
                                                               OrganizeProcessCmdCenter,
                                                               OrganizeViewCmdCenter,
-                                                              CreateProcess
+                                                              CreateProcess }
         );
 
         // Folder
@@ -269,9 +269,9 @@ namespace ORMModels.DomainModels
             name: "FOLDER",
             description: "Folder category",
             category: null,
-            permissions: CreateFolder,
+            permissions: new PermissionInfo[] { CreateFolder,
                                                           RenameFolder,
-                                                          DeleteFolder
+                                                          DeleteFolder }
         );
 
         // Dashboard
@@ -393,7 +393,7 @@ namespace ORMModels.DomainModels
             name: "DASHBOARD",
             description: "Dashboard category",
             category: null,
-            permissions: RenameDashboard,
+            permissions: new PermissionInfo[] { RenameDashboard,
                                                          PublishForDashboard,
                                                          EditOwnerDashboard,
                                                          LockUnlockDashboard,
@@ -408,7 +408,7 @@ namespace ORMModels.DomainModels
                                                          ExportDashboard,
                                                          PrintDashboard,
                                                          UseFilteringFunctions,
-                                                         RemoveFilterForDashboard
+                                                         RemoveFilterForDashboard }
         );
 
         // Report
@@ -521,7 +521,7 @@ namespace ORMModels.DomainModels
                                                          name: "REPORT",
                                                          description: "Report category",
                                                          category: null,
-                                                         permissions:
+                                                         permissions: new PermissionInfo[] {
                                                          RenameReport,
                                                          PublishForReport,
                                                          EditOwnerReport,
@@ -536,7 +536,7 @@ namespace ORMModels.DomainModels
                                                          EditCommentReport,
                                                          ExportReport,
                                                          PrintReport,
-                                                         UseFilteringFunctionsReport
+                                                         UseFilteringFunctionsReport }
                                                       );
 
         /// <summary>
@@ -694,7 +694,7 @@ namespace ORMModels.DomainModels
           name: "EXCELADDIN",
           description: "Excel Add-in category",
           category: null,
-          permissions: FormulaWizard,
+          permissions: new PermissionInfo[] { FormulaWizard,
                        FormulaDrillDown,
                        DataEntryFromAddIn,
                        LinkToFormula,
@@ -714,7 +714,7 @@ namespace ORMModels.DomainModels
                        EnvironmentConfiguration,
                        ReportingTreeSelector,
                        ReportingTreeNodeSelector,
-                       ReportingTreeDuplicator
+                       ReportingTreeDuplicator }
        );
 
         /// <summary>
@@ -843,13 +843,13 @@ namespace ORMModels.DomainModels
             name:"WORKBOOK",
             description: "Workbook category",
             category:null,
-            permissions: CopyWorkbook,
+            permissions: new PermissionInfo[] { CopyWorkbook,
                                                          RenameWorkbook,
                                                          CreateNewWorkbook,
                                                          SaveAsWorkbook,
                                                          WritebackWorkbook,
                                                          DeleteWorkbook,
-                                                         ToolbarVisibleWorkbook
+                                                         ToolbarVisibleWorkbook }
         );
 
         /// <summary>
@@ -902,12 +902,12 @@ namespace ORMModels.DomainModels
             name:"OLAP_MANAGER",
             description: "OLAP Manager category",
             category: null,
-            permissions: OlapAddCubeAndSaveCube,                            
+            permissions: new PermissionInfo[] { OlapAddCubeAndSaveCube,                            
                                                             OlapCopyAndDeleteCube,
                                                             OlapNavigation,
                                                             OlapManageBuild,
                                                             OlapManageLoadAll,
-                                                            OlapManageRefresh
+                                                            OlapManageRefresh }
         );
 
         /// <summary>
@@ -1020,7 +1020,7 @@ namespace ORMModels.DomainModels
             name: "PROCESS",
             description: "Process category",
             category: null,
-            permissions:
+            permissions: new PermissionInfo[] {
                                                             DesignProcess,
                                                             CopyProcess,
                                                             OverwriteProcess,
@@ -1033,7 +1033,7 @@ namespace ORMModels.DomainModels
                                                             CreateProcessDoc,
                                                             ViewProcessDoc,
                                                             RenameProcess,
-                                                            DeleteProcess
+                                                            DeleteProcess }
         );
 
 
@@ -1154,7 +1154,7 @@ namespace ORMModels.DomainModels
             name: "VIEW",
             description: "View category",
             category: null,
-            permissions: RenameView,
+            permissions: new PermissionInfo[] { RenameView,
                                                          PublishForView,
                                                          EditOwnerView,
                                                          LockUnlockView,
@@ -1169,7 +1169,7 @@ namespace ORMModels.DomainModels
                                                          EditCommentView,
                                                          ExportView,
                                                          PrintView,
-                                                         UseDataEntry
+                                                         UseDataEntry }
         );
 
         /// <summary>
@@ -1200,9 +1200,9 @@ namespace ORMModels.DomainModels
             name: "CALCULATEDCOLUMN",
             description: "Calculated column category",
             category: null,
-            permissions: CreateCalculatedColumns,
+            permissions: new PermissionInfo[] { CreateCalculatedColumns,
                                                           EditCalculatedColumns,
-                                                          DeleteCalculatedColumns
+                                                          DeleteCalculatedColumns }
         );
 
         /// <summary>
@@ -1291,7 +1291,7 @@ namespace ORMModels.DomainModels
             name: "FILTER",
             description: "Filter category",
             category: null,
-            permissions: CreateFilterItem,
+            permissions: new PermissionInfo[] { CreateFilterItem,
                                                          SaveFilterItem,
                                                          RenameFilterItem,
                                                          PublishForFilterItem,
@@ -1301,7 +1301,7 @@ namespace ORMModels.DomainModels
                                                          DeleteFilterItem,
                                                          UseFilteringFunctionsForProcess,
                                                          EditAdvancedFilter,
-                                                         RemoveFilter
+                                                         RemoveFilter }
         );
 
         /// <summary>

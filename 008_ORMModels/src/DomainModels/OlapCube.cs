@@ -97,7 +97,7 @@ namespace ORMModels.DomainModels
         }
         public string Description { get; set; } = string.Empty;
         public string CubeTableName { get; set; } = string.Empty;
-        public DataSourceType DatabaseType { get; set; } = DataSourceType.SqlDatabase;
+        public DataSourceType DatabaseType { get; set; } = DataSourceType.SQLSERVER;
         public DateTime CreatedDate { get; set; }
         public DateTime ModifiedDate { get; set; }
         /// <summary>

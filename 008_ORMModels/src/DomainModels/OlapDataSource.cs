@@ -61,7 +61,7 @@ namespace ORMModels.DomainModels
             var _tableDictionary = new Dictionary<string, string>();
             Dictionary<string, string> _fieldDictionary = new Dictionary<string, string>();
 
-            newDataSource.ID = ShortGuid.NewGuid();
+            newDataSource.ID = Shared.Objects.GuidExtensions.GenerateShortGuid(Guid.NewGuid());
             newDataSource.CreatedBy = oldDataSource.CreatedBy;
             newDataSource.CreatedDate = DateTime.Now;
             // An empty or null cubeID keeps the source's cube; any other value moves the copy to
@@ -98,7 +98,7 @@ namespace ORMModels.DomainModels
             //Add OlapDataSourceFields
             foreach (OlapDataSourceField olapField in oldDataSource.Fields)
             {
-                string newFieldID = ShortGuid.NewGuid();
+                string newFieldID = Shared.Objects.GuidExtensions.GenerateShortGuid(Guid.NewGuid());
                 // Every field gets a map entry, including fields that are skipped below, so the
                 // returned map can point to IDs with no copied field.
                 _fieldDictionary.Add(olapField.ID, newFieldID);
@@ -157,7 +157,7 @@ namespace ORMModels.DomainModels
             
             // Date tracking rows are copied only under DateTracking; under any other type the copy
             // has none.
-            if(oldDataSource.TrackingType == OlapDataSourceTrackingType.DateTracking)
+            if(oldDataSource.TrackingType == OlapDataSourceTrackingType.DATE)
             {
                 foreach(var olapDateField in oldDataSource.DateTrackingFields)
                 {
@@ -507,7 +507,7 @@ namespace ORMModels.DomainModels
             get
             {
                 return (IsDynamicData
-                    && TrackingType == OlapDataSourceTrackingType.TriggerTracking
+                    && TrackingType == OlapDataSourceTrackingType.TRIGGER
                     && Trackings != null
                     && Trackings.Count > 0);
             }
@@ -521,7 +521,7 @@ namespace ORMModels.DomainModels
             get
             {
                 return (IsDynamicData
-                    && TrackingType == OlapDataSourceTrackingType.DateTracking
+                    && TrackingType == OlapDataSourceTrackingType.DATE
                     && DateTrackingFields != null
                     && DateTrackingKeys != null
                     && DateTrackingFields.Count > 0

@@ -24,7 +24,7 @@ namespace ORMModels.DomainModels
         /// <summary>
         /// A new field defaults to a dimension until Type is set.
         /// </summary>
-        private OlapElementType _type = OlapElementType.Dimension;
+        private OlapElementType _type = OlapElementType.Dimensions;
         private bool _isCalculatedField;
 
         public OlapDataSourceField() { }

@@ -22,7 +22,7 @@ namespace ORMModels.DomainModels
         /// <summary>
         /// Defaults to Equal when nothing is stored.
         /// </summary>
-        private CaltetixFilterOperator _defaultOperator = CaltetixFilterOperator.Equal;
+        private CaltetixFilterOperator _defaultOperator = CaltetixFilterOperator.EQUAL;
 
         public CaltetixFilterOperator DefaultOperator
         {

@@ -20,7 +20,7 @@ namespace ORMModels.DomainModels
         private string _countrySymbolCode = string.Empty;
         private string _dateFormat = string.Empty;
         private string _timeFormat = string.Empty;
-        private NegativeFormat _negativeFormat = NegativeFormat.WithParenthesisInRed;
+        private NegativeFormat _negativeFormat = NegativeFormat.Parenthesis;
         private string _customFormat = string.Empty;
 
         public ReportCustomCalculFieldFormat()

@@ -30,7 +30,7 @@ namespace ORMModels.DomainModels
         /// Default is Vertical even though the default Height (612) is smaller than the default
         /// Width (792); the code never checks orientation against the dimensions.
         /// </summary>
-        private BICoreModels.Orientation paperOrientation = BICoreModels.Orientation.Vertical;
+        private BICoreModels.Orientation paperOrientation = BICoreModels.Orientation.Portrait;
         public BICoreModels.Orientation PaperOrientation
         {
             get { return this.paperOrientation; }

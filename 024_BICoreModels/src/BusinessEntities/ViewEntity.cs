@@ -1864,7 +1864,7 @@ namespace BICoreModels.BusinessEntities
                 {
                     var tmpSubTotal = this.GetSubTotal(tmpField, tempColumn);
                     
-                    if (ProcessEntity.IsMeasureField(tmpField.DataFieldTypeGroup) && tmpSubTotal != SubTotalTypes.NotSet)
+                    if (ProcessEntity.IsMeasureField(tmpField.DataFieldTypeGroup) && tmpSubTotal != SubTotalTypes.NONE)
                     {
                         returnIndex = counter;
                         break;

@@ -5,5 +5,7 @@ namespace BICoreModels.BusinessEntities
     /// </summary>
     public class ViewGroupEntity
     {
+        public string FieldKey { get; set; }
+        public BasicSortOrderEnum SortOrder { get; set; }
     }
 }

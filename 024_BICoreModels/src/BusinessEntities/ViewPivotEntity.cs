@@ -5,5 +5,6 @@ namespace BICoreModels.BusinessEntities
     /// </summary>
     public class ViewPivotEntity
     {
+        public string FieldKey { get; set; }
     }
 }

@@ -5,5 +5,13 @@ namespace BICoreModels.Views
     /// </summary>
     public class MeasureWithParentNameView
     {
+        public string ID { get; set; }
+        public string Description { get; set; }
+        public string FieldKey { get; set; }
+        public string DataType { get; set; }
+        public int Precision { get; set; }
+        public int Scale { get; set; }
+        public string ParentId { get; set; }
+        public string ParentName { get; set; }
     }
 }

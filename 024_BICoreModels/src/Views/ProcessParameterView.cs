@@ -17,6 +17,6 @@ namespace BICoreModels.Views
         /// <summary>
         /// Parameters are treated as strings unless another type is set.
         /// </summary>
-        public JavaScriptType DataType { get; set; } = JavaScriptType.string_type;
+        public JavaScriptType DataType { get; set; } = JavaScriptType.String;
     }
 }

@@ -13,7 +13,7 @@ public static class ContextManagerExtensions
         // the two listed user types qualify. A null context manager throws.
         return contextManager.UserId == "ADMIN" ||
                contextManager.UserId == "ADMCA" ||
-               contextManager.UserType == UserType.GlobalSecurityOfficer ||
-               contextManager.UserType == UserType.DomainUserAdmin;
+               contextManager.UserType == UserType.ADMIN_User ||
+               contextManager.UserType == UserType.System_Manager_User;
     }
 }

@@ -156,15 +156,15 @@ namespace Dratalia.Services.ServiceFactory
                     // throws InvalidCastException, both before the switch runs.
                     switch ((DataSourceType)obj)
                     {
-                        case DataSourceType.SqlServer:
+                        case DataSourceType.SQLSERVER:
                             typeName = "Dratalia.Services.SqlDatabaseCreation";
                             break;
 
-                        case DataSourceType.Db2:
+                        case DataSourceType.ISERIES:
                             typeName = "Dratalia.Services.Db2DatabaseCreation";
                             break;
 
-                        case DataSourceType.Oracle:
+                        case DataSourceType.ORACLE:
                             break;
 
                         // Any value not listed, including undefined numeric values cast to the
