@@ -17,14 +17,14 @@ namespace Wix.Common.UI
         /// <summary>
         /// The placeholder is the major version, e.g. "10.0".
         /// </summary>
-        private static readonly CompositeFormat _releasesJsonUrlTemplate =
-            CompositeFormat.Parse("https://dotnetcli.blob.core.windows.net/dotnet/release-metadata/{0}/releases.json");
+        private static readonly string _releasesJsonUrlTemplate =
+            "https://dotnetcli.blob.core.windows.net/dotnet/release-metadata/{0}/releases.json";
         /// <summary>
         /// The placeholder is the full release version, used twice, e.g. "10.0.1" yields
         /// dotnet-hosting-10.0.1-win.exe under Runtime/10.0.1.
         /// </summary>
-        private static readonly CompositeFormat _hostingBundleUrlTemplate =
-            CompositeFormat.Parse("https://builds.dotnet.microsoft.com/dotnet/aspnetcore/Runtime/{0}/dotnet-hosting-{0}-win.exe");
+        private static readonly string _hostingBundleUrlTemplate =
+            "https://builds.dotnet.microsoft.com/dotnet/aspnetcore/Runtime/{0}/dotnet-hosting-{0}-win.exe";
 
         private readonly IEngine _engine;
         private readonly string _releasesJsonUrl;

@@ -70,7 +70,7 @@ public class ApplyCompleteEventHandler : IEventHandler<ApplyCompleteEventArgs>
 
     private void TransitionToFinishPhase()
     {
-        PageType pageType = _contextHelper.ApplyStatus < 0 ? PageType.ErrorFinalPage : PageType.FinishPage;
+        PageType pageType = _contextHelper.ApplyStatus < 0 ? PageType.FinishErrorPage : PageType.FinishPage;
         _wizardViewModel.GoToNextPage(pageType);
     }
 

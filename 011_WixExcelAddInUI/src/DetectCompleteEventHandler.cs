@@ -76,7 +76,7 @@ public class DetectCompleteEventHandler : IEventHandler<DetectCompleteEventArgs>
         {
             // Downgrade and same-version runs are refused with a desktop dialog before any page is
             // shown.
-            case VersionStatus.Downgrade:
+            case VersionStatus.NewerAlreadyInstalled:
                 _contextHelper.BurnInstallationState = BurnInstallationState.Detecting;
                 engine.LogError("An attempt to downgrade the application was made since a newer version of the application already exists.", null);
                 _interactionService.ShowErrorDialogOnDesktop(
@@ -85,7 +85,7 @@ public class DetectCompleteEventHandler : IEventHandler<DetectCompleteEventArgs>
                 _interactionService.Shutdown(1602);
                 break;
 
-            case VersionStatus.Minor:
+            case VersionStatus.Current:
                 _contextHelper.BurnInstallationState = BurnInstallationState.Detecting;
                 engine.LogError("An attempt to modify the application was made since the same version of the application already exists.", null);
                 _interactionService.ShowErrorDialogOnDesktop(
@@ -94,7 +94,7 @@ public class DetectCompleteEventHandler : IEventHandler<DetectCompleteEventArgs>
                 _interactionService.Shutdown(1602);
                 break;
 
-            case VersionStatus.Major:
+            case VersionStatus.OlderInstalled:
                 _contextHelper.BurnInstallationState = BurnInstallationState.Detecting;
                 engine.LogInformation("An attempt to upgrade the application was made since an older version of the application already exists.");
                 // Declining the upgrade shuts down without setting a launch action or changing the

@@ -110,8 +110,8 @@ namespace Wix.ExcelAddIn.UI
                     }
 
                     // The dialog is shown through the interaction service with the root window as
-                    // owner; result is read after this call returns.
-                    _interactionService.RunAsync(() =>
+                    // owner; Run waits for it, so result is read after the user answered.
+                    _interactionService.Run(() =>
                     {
                         var wixBundleName = _wixBuiltInVariablesRepository.WixBundleName;
                         result = MessageBox.Show(

@@ -79,8 +79,8 @@ namespace Wix.ExcelAddIn.UI
                             InteractionService.RunInBackground(() =>
                             {
                                 var panel = new FlowDocument();
-                                // The memory stream is not rewound after CopyTo, so its position
-                                // sits at the end when Load reads it.
+                                // Rewound after CopyTo, so Load reads the licence from its start.
+                                mStream.Position = 0;
                                 new TextRange(panel.ContentStart, panel.ContentEnd).Load(mStream, DataFormats.Rtf);
                                 LicenseDocument = panel;
                             }, t);

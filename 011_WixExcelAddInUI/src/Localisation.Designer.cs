@@ -724,7 +724,7 @@ namespace Wix.ExcelAddIn.UI {
         }
         
         /// <summary>
-        ///   Looks up a localized string similar to Registering user.
+        ///   Looks up a localized string similar to Registering product.
         /// </summary>
         public static string ProgressPage_RegisterProduct {
             get {
@@ -733,7 +733,7 @@ namespace Wix.ExcelAddIn.UI {
         }
         
         /// <summary>
-        ///   Looks up a localized string similar to Removing existing products.
+        ///   Looks up a localized string similar to Registering user.
         /// </summary>
         public static string ProgressPage_RegisterUser {
             get {
@@ -742,7 +742,7 @@ namespace Wix.ExcelAddIn.UI {
         }
         
         /// <summary>
-        ///   Looks up a localized string similar to Removing files.
+        ///   Looks up a localized string similar to Removing existing products.
         /// </summary>
         public static string ProgressPage_RemoveExistingProducts {
             get {

@@ -25,8 +25,8 @@ Public Class GlobalDimensionDAL
            ' "0" maps to column and "1" to group. Any other value leaves RecordType at its
            ' default.
            Select Case values(3).ToString()
-               Case "0" : info.RecordType = GlobalDimensionInfo.ebieGlobalDimensionTypes.ebiColumn
-               Case "1" : info.RecordType = GlobalDimensionInfo.ebieGlobalDimensionTypes.ebiGroup
+               Case "0" : info.RecordType = GlobalDimensionInfo.ebieGlobalDimensionTypes.STAR_DIM
+               Case "1" : info.RecordType = GlobalDimensionInfo.ebieGlobalDimensionTypes.STAR_ELEM
            End Select
            If values(4) IsNot Nothing Then info.DataType = values(4).ToString()
            Long.TryParse(values(5).ToString(), info.ScriptID)

@@ -305,9 +305,9 @@ Public Class ProcessDAL
             ' treated as a script variable.
             Select Case [processVar].VariableSubType
                 Case VariableSubType.Select
-                    var.VariableType = VariableInfo.VariableTypeEnum.Excel
+                    var.VariableType = VariableInfo.VariableTypeEnum.Constant
                 Case Else
-                    var.VariableType = VariableInfo.VariableTypeEnum.Script
+                    var.VariableType = VariableInfo.VariableTypeEnum.VBScript
             End Select
             var.VariableScript = processVar.VariableScript
             vars.Add(var)
@@ -350,8 +350,8 @@ Public Class ProcessDAL
                 End If
 
                 ' Do the same for second default value if it exists
-                If param.MultiplicityOperator = StoredProcedureInfo.StoredProcedureOperator.BetweenInclusive And Not String.IsNullOrEmpty(param.SecondDefaultValue) Then
-                    ' The second default is only looked up for BetweenInclusive parameters
+                If param.MultiplicityOperator = StoredProcedureInfo.StoredProcedureOperator.FromTo And Not String.IsNullOrEmpty(param.SecondDefaultValue) Then
+                    ' The second default is only looked up for FromTo parameters
                     ' whose first default was a global variable. Its own text is sent without
                     ' checking for the "@@" prefix.
                     response = processClient.GetVariableValue(envId, param.SecondDefaultValue)
@@ -423,12 +423,12 @@ Public Class ProcessDAL
         If storedProcEntity IsNot Nothing Then
             For Each param As ProcessStoredProcedureParameterEntity In storedProcEntity.Parameters
                 Select Case param.Operator
-                    Case StoredProcedureOperator.NotApplicable
-                        procOp = StoredProcedureInfo.StoredProcedureOperator.NotApplicable
-                    Case StoredProcedureOperator.Equal
-                        procOp = StoredProcedureInfo.StoredProcedureOperator.Equal
-                    Case StoredProcedureOperator.BetweenInclusive
-                        procOp = StoredProcedureInfo.StoredProcedureOperator.BetweenInclusive
+                    Case StoredProcedureOperator.Single
+                        procOp = StoredProcedureInfo.StoredProcedureOperator.Single
+                    Case StoredProcedureOperator.Multiple
+                        procOp = StoredProcedureInfo.StoredProcedureOperator.Multiple
+                    Case StoredProcedureOperator.FromTo
+                        procOp = StoredProcedureInfo.StoredProcedureOperator.FromTo
                 End Select
 
 
@@ -477,12 +477,12 @@ Public Class ProcessDAL
             For Each param As StoredProcedureInfo.StoredProcedureParameterInfo In storedProc.Parameters
                 procOp = New ProcessStoredProcedureParameterEntity
                 Select Case param.MultiplicityOperator
-                    Case StoredProcedureInfo.StoredProcedureOperator.NotApplicable
-                        procOp.Operator = StoredProcedureOperator.NotApplicable
-                    Case StoredProcedureInfo.StoredProcedureOperator.Equal
-                        procOp.Operator = StoredProcedureOperator.Equal
-                    Case StoredProcedureInfo.StoredProcedureOperator.BetweenInclusive
-                        procOp.Operator = StoredProcedureOperator.BetweenInclusive
+                    Case StoredProcedureInfo.StoredProcedureOperator.Single
+                        procOp.Operator = StoredProcedureOperator.Single
+                    Case StoredProcedureInfo.StoredProcedureOperator.Multiple
+                        procOp.Operator = StoredProcedureOperator.Multiple
+                    Case StoredProcedureInfo.StoredProcedureOperator.FromTo
+                        procOp.Operator = StoredProcedureOperator.FromTo
                 End Select
 
                 procOp.FieldName = param.FieldName

@@ -208,7 +208,7 @@ Partial Public Class Functions
                     Dim str As New StringBuilder
                     ' load process if necessary
 
-                    Dim prompt As CatalogProcessPromptInfo
+                    Dim prompt As PromptInfo
                     ' Dimension ids are matched in lower case.
                     Dim catalogDimension As ColumnInfo = FindHelpers.FindColumnByName(process.CatalogPublishedDimensionColumns, dimensionID.ToLower)
 

@@ -284,7 +284,7 @@ Partial Public Class Functions
                     Dim lSourceName As String = String.Empty
                     ' An empty string from IsFieldAvailableToUser means the current user may see
                     ' the column.
-                    If (DescriptiveColumn.ColumnFieldType = [Enum].ColumnType.DESCRIPTIVE Or DescriptiveColumn.ColumnFieldType = [Enum].ColumnType.NONE) AndAlso IsFieldAvailableToUser(catalogProcessId, DescriptiveColumn.ColumnVisibleLevel, lSourceName) = String.Empty Then
+                    If (DescriptiveColumn.ColumnFieldType = ColumnFieldType.Descriptive Or DescriptiveColumn.ColumnFieldType = ColumnFieldType.None) AndAlso IsFieldAvailableToUser(catalogProcessId, DescriptiveColumn.ColumnVisibleLevel, lSourceName) = String.Empty Then
                         ' Only process version 0 filters the output by the slice's selected
                         ' dimensions. For other versions, every available descriptive column is
                         ' written.

@@ -62,7 +62,7 @@ Public Class StoredProcedure
                     procRow.Cells(1).ErrorText = Dratalia.SharedResources.SharedResourceManager.GetString("MSG_EMPTY_VALUES")
                 End If
                 ' Disable second value cell for non multiple operators
-                If spParam.MultiplicityOperator = StoredProcedureInfo.StoredProcedureOperator.Between Then
+                If spParam.MultiplicityOperator = StoredProcedureInfo.StoredProcedureOperator.FromTo Then
                     procRow.Cells(3).ReadOnly = False ' Second value cell
                     ' Add validation error if the value is empty
                     If String.IsNullOrEmpty(spParam.SecondDefaultValue) Then
@@ -130,7 +130,7 @@ Public Class StoredProcedure
             Case "secondValueColumn" 'second value cell for mulpiplicity operators only  
                 ' Second values are only required for Between, and other rows cannot edit that
                 ' cell.
-                If Me._process.ProcessStoredProcedure.Parameters.Item(e.RowIndex).MultiplicityOperator = StoredProcedureInfo.StoredProcedureOperator.Between Then
+                If Me._process.ProcessStoredProcedure.Parameters.Item(e.RowIndex).MultiplicityOperator = StoredProcedureInfo.StoredProcedureOperator.FromTo Then
                     If String.IsNullOrEmpty(e.FormattedValue.ToString()) Then
                         Me.parametersGrid.Rows(e.RowIndex).Cells(e.ColumnIndex).ErrorText = Dratalia.SharedResources.SharedResourceManager.GetString("MSG_EMPTY_VALUES")
                     Else
