@@ -229,7 +229,8 @@ namespace BICoreModels
 		ODBC_NETSUITE = 19,
 		ACUMATICA = 20,
 		SAGE_INTACCT = 21,
-		ODOO = 22
+		ODOO = 22,
+		AZURE_SQL_DATA_WAREHOUSE = 23
 	}
 
 	public enum DatabaseType

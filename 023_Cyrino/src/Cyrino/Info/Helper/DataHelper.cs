@@ -114,7 +114,7 @@ namespace Cyrino.Info.Helper
             {
                 case DataSourceType.SQLSERVER:
                 case DataSourceType.AZURE_SQL_DATA_WAREHOUSE:
-                case DataSourceType.MSACCESS:
+                case DataSourceType.ACCESS:
                     startDelimiter = brackets[0].ToString();
                     endDelimiter = brackets[1].ToString();
                     break;
@@ -122,10 +122,10 @@ namespace Cyrino.Info.Helper
                     startDelimiter = tildes[0].ToString();
                     endDelimiter = tildes[1].ToString();
                     break;
-                case DataSourceType.DB2:
+                case DataSourceType.ISERIES:
                 case DataSourceType.ORACLE:
-                case DataSourceType.PGSQL:
-                case DataSourceType.SQLSERVEROD:
+                case DataSourceType.ODBC_POSTGRESQL:
+                case DataSourceType.ODBCSQLSERVER:
                     startDelimiter = doubleQuotes[0].ToString();
                     endDelimiter = doubleQuotes[1].ToString();
                     break;
@@ -174,7 +174,7 @@ namespace Cyrino.Info.Helper
         {
             switch (dataSource.DataSourceType)
             {
-                case DataSourceType.MSACCESS:
+                case DataSourceType.ACCESS:
                     return "IIf(" + FormatFieldWithBrackets(column, dataSource, false) + "is Null," + valueIfNull + "," + FormatFieldWithBrackets(column, dataSource, false) + ")";
                 case DataSourceType.ORACLE:
                     // A literal zero keeps numeric COALESCE on Oracle; any other value casts the
@@ -200,8 +200,8 @@ namespace Cyrino.Info.Helper
                     return ":param" + count;
                 case DataSourceType.OLEDB:
                 case DataSourceType.MYSQL:
-                case DataSourceType.MSACCESS:
-                case DataSourceType.SQLSERVEROD:
+                case DataSourceType.ACCESS:
+                case DataSourceType.ODBCSQLSERVER:
                     return "?";
                 default:
                     return "@param" + count;
@@ -248,8 +248,8 @@ namespace Cyrino.Info.Helper
                 {
                     case DataSourceType.SQLSERVER: //sqlserver
                     case DataSourceType.AZURE_SQL_DATA_WAREHOUSE:
-                    case DataSourceType.MSACCESS:
-                    case DataSourceType.SQLSERVEROD:
+                    case DataSourceType.ACCESS:
+                    case DataSourceType.ODBCSQLSERVER:
                         // Replace affects every occurrence, so subqueries that contain the same
                         // text also receive TOP.
                         if (statement.Contains("SELECT DISTINCT "))
@@ -262,11 +262,11 @@ namespace Cyrino.Info.Helper
                         }
                         break;
                     case DataSourceType.MYSQL: //mysql
-                    case DataSourceType.PGSQL:
+                    case DataSourceType.ODBC_POSTGRESQL:
                         query.Append(statement);
                         query.Append(" LIMIT " + topX);
                         break;
-                    case DataSourceType.DB2: //DB2
+                    case DataSourceType.ISERIES: //DB2
                         // FETCH FIRST has to come before WITH UR, so it is inserted in front of
                         // that clause when present.
                         if (statement.Contains(" WITH UR"))
@@ -339,7 +339,7 @@ namespace Cyrino.Info.Helper
                         result.Append(sourceField);
                         break;
                     case DataSourceType.AZURE_SQL_DATA_WAREHOUSE:
-                    case DataSourceType.MSACCESS:
+                    case DataSourceType.ACCESS:
                         result.Append(sourceField);
                         result.Append(" as [" + column.ColumnName.Replace("'", "''") + "]");
                         break;
@@ -347,9 +347,9 @@ namespace Cyrino.Info.Helper
                         result.Append(sourceField);
                         result.Append(" as `" + column.ColumnName.Replace("'", "''") + "`");
                         break;
-                    case DataSourceType.DB2:
-                    case DataSourceType.PGSQL:
-                    case DataSourceType.SQLSERVEROD:
+                    case DataSourceType.ISERIES:
+                    case DataSourceType.ODBC_POSTGRESQL:
+                    case DataSourceType.ODBCSQLSERVER:
                         result.Append(sourceField);
                         result.Append(" as \"" + column.ColumnName.Replace("'", "''") + "\"");
                         break;
@@ -387,15 +387,15 @@ namespace Cyrino.Info.Helper
 
             switch (delimiter)
             {
-                case FieldDelimiter.SQUOTE:
+                case FieldDelimiter.SingleQuotes:
                     startDelimiter = "'";
                     endDelimiter = "'";
                     break;
-                case FieldDelimiter.DQUOTE:
+                case FieldDelimiter.DoubleQuotes:
                     startDelimiter = "\"";
                     endDelimiter = "\"";
                     break;
-                case FieldDelimiter.BRACKETS:
+                case FieldDelimiter.Brackets:
                     startDelimiter = "[";
                     endDelimiter = "]";
                     break;
