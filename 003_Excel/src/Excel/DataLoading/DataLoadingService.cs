@@ -155,7 +155,7 @@ public class DataLoadingService
             queryAggregateModel.OrderBy.Add(new QueryOrderByModel()
             {
                 FieldKeyInScript = columnInfo.FieldKeyInScript,
-                AscendingOrDescending = orderByAD.Equals("asc", StringComparison.OrdinalIgnoreCase) ? QueryOrderByDirection.ascending : QueryOrderByDirection.descending,
+                AscendingOrDescending = orderByAD.Equals("asc", StringComparison.OrdinalIgnoreCase) ? QueryOrderByDirection.Ascending : QueryOrderByDirection.Descending,
             });
         }
 
@@ -171,7 +171,7 @@ public class DataLoadingService
             {
                 var combinedReportingGroups = new QueryFilterModel
                 {
-                    Type = QueryFilterType.Predicate,
+                    Type = QueryFilterType.Group,
                     GroupType = QueryFilterGroupType.Or,
                     Children = filterModels,
                 };
@@ -186,7 +186,7 @@ public class DataLoadingService
                 {
                     queryAggregateModel.RootFilterGroup = new QueryFilterModel
                     {
-                        Type = QueryFilterType.Predicate,
+                        Type = QueryFilterType.Group,
                         GroupType = QueryFilterGroupType.And,
                         Children = new List<QueryFilterModel>(2)
                         {
@@ -215,7 +215,7 @@ public class DataLoadingService
         {
             var queryFilterModel = new QueryFilterModel
             {
-                Type = QueryFilterType.Predicate,
+                Type = QueryFilterType.Group,
                 GroupType = QueryFilterGroupType.And,
                 Children = new List<QueryFilterModel>()
             };
@@ -278,14 +278,14 @@ public class DataLoadingService
                 filterModel.Children.Add(
                     new QueryFilterModel
                     {
-                        Type = QueryFilterType.Simple,
+                        Type = QueryFilterType.Filter,
                         FieldKeyInScript = columnInfo.FieldKeyInScript,
                         Operator = paramType == ExcelFunctionParamType.ListOfItems ? BaseQueryFilterOperationSimple.inList.ToString() : BaseQueryFilterOperationSimple.notInList.ToString(),
                         Values = splittedList.ToList()
                     });
 
                 // When no null-handling child was added, the lone simple filter is returned
-                // without its Predicate wrapper.
+                // without its Group wrapper.
                 return filterModel.Children.Count == 1 ? filterModel.Children[0] : filterModel;
 
             case ExcelFunctionParamType.RangeOfItems:
@@ -306,7 +306,7 @@ public class DataLoadingService
                     ValidateParameterType(ref splittedRange[1], columnInfo, omitGlobalVariable: true);
                     filterModel.Children.Add(new QueryFilterModel
                     {
-                        Type = QueryFilterType.Simple,
+                        Type = QueryFilterType.Filter,
                         FieldKeyInScript = columnInfo.FieldKeyInScript,
                         Operator = paramType == ExcelFunctionParamType.RangeOfItems ? BaseQueryFilterOperationSimple.smallerEqual.ToString() : BaseQueryFilterOperationSimple.greaterThan.ToString(),
                         Values = new List<string> { splittedRange[1] }
@@ -317,7 +317,7 @@ public class DataLoadingService
                     ValidateParameterType(ref splittedRange[0], columnInfo, omitGlobalVariable: true);
                     filterModel.Children.Add(new QueryFilterModel
                     {
-                        Type = QueryFilterType.Simple,
+                        Type = QueryFilterType.Filter,
                         FieldKeyInScript = columnInfo.FieldKeyInScript,
                         Operator = paramType == ExcelFunctionParamType.RangeOfItems ? BaseQueryFilterOperationSimple.greaterEqual.ToString() : BaseQueryFilterOperationSimple.smallerThan.ToString(),
                         Values = new List<string> { splittedRange[0] }
@@ -334,7 +334,7 @@ public class DataLoadingService
                     {
                         filterModel.Children.Add(new QueryFilterModel
                         {
-                            Type = QueryFilterType.Simple,
+                            Type = QueryFilterType.Filter,
                             FieldKeyInScript = columnInfo.FieldKeyInScript,
                             Operator = paramType == ExcelFunctionParamType.RangeOfItems ? BaseQueryFilterOperationSimple.between.ToString() : BaseQueryFilterOperationSimple.notBetween.ToString(),
                             Values = new List<string> { splittedRange[0], splittedRange[1] }
@@ -361,7 +361,7 @@ public class DataLoadingService
 
                 filterModel.Children.Add(new QueryFilterModel
                 {
-                    Type = QueryFilterType.Simple,
+                    Type = QueryFilterType.Filter,
                     FieldKeyInScript = columnInfo.FieldKeyInScript,
                     Operator = operation,
                     Values = new List<string> { itemValue.Replace('*', '%').Replace('?', '_') }
@@ -371,7 +371,7 @@ public class DataLoadingService
             case ExcelFunctionParamType.NullValue:
                 return new QueryFilterModel
                 {
-                    Type = QueryFilterType.Simple,
+                    Type = QueryFilterType.Filter,
                     FieldKeyInScript = columnInfo.FieldKeyInScript,
                     Operator = BaseQueryFilterOperationSimple.isNull.ToString(),
                 };
@@ -379,7 +379,7 @@ public class DataLoadingService
             case ExcelFunctionParamType.NotNullValue:
                 return new QueryFilterModel
                 {
-                    Type = QueryFilterType.Simple,
+                    Type = QueryFilterType.Filter,
                     FieldKeyInScript = columnInfo.FieldKeyInScript,
                     Operator = BaseQueryFilterOperationSimple.isNotNull.ToString(),
                 };
@@ -395,7 +395,7 @@ public class DataLoadingService
         {
             var filterModel = new QueryFilterModel()
             {
-                Type = QueryFilterType.Predicate,
+                Type = QueryFilterType.Group,
                 Children = new List<QueryFilterModel>()
             };
 
@@ -404,7 +404,7 @@ public class DataLoadingService
                 filterModel.GroupType = QueryFilterGroupType.And;
                 filterModel.Children.Add(new QueryFilterModel
                 {
-                    Type = QueryFilterType.Simple,
+                    Type = QueryFilterType.Filter,
                     FieldKeyInScript = columnInfo.FieldKeyInScript,
                     Operator = BaseQueryFilterOperationSimple.isNotNull.ToString()
                 });
@@ -414,7 +414,7 @@ public class DataLoadingService
                 filterModel.GroupType = QueryFilterGroupType.Or;
                 filterModel.Children.Add(new QueryFilterModel
                 {
-                    Type = QueryFilterType.Simple,
+                    Type = QueryFilterType.Filter,
                     FieldKeyInScript = columnInfo.FieldKeyInScript,
                     Operator = BaseQueryFilterOperationSimple.isNull.ToString()
                 });
@@ -448,7 +448,7 @@ public class DataLoadingService
         }
         var cultureInfo = UseLegacyDateParsing ? System.Globalization.CultureInfo.CurrentCulture : InputValueCulture;
 
-        if (columnInfo.DrataliaDataType == DrataliaDataTypes.Date)
+        if (columnInfo.DrataliaDataType == DrataliaDataTypes.DATE)
         {
             // Tries the culture-aware parse first and the fixed invariant formats after it. Either
             // one succeeding is enough.
@@ -466,7 +466,7 @@ public class DataLoadingService
                 throw new DataLoadingException("#Parameter!", $"The value '{value}' is not valid for the dimension '{columnInfo.ColumnFullName_SourceAndField}'");
             }
         }
-        else if (columnInfo.DrataliaDataType == DrataliaDataTypes.DateTimeMilliSecond || columnInfo.DrataliaDataType == DrataliaDataTypes.DateTimeSecond)
+        else if (columnInfo.DrataliaDataType == DrataliaDataTypes.DATETIME)
         {
             if (DateTime.TryParse(value, cultureInfo, System.Globalization.DateTimeStyles.None, out DateTime dateTimeValue)
                 || DateTime.TryParseExact(value, _dateTimeFormats, System.Globalization.CultureInfo.InvariantCulture, System.Globalization.DateTimeStyles.None, out dateTimeValue)
@@ -482,7 +482,7 @@ public class DataLoadingService
                 throw new DataLoadingException("#Parameter!", $"The value '{value}' is not valid for the dimension '{columnInfo.ColumnFullName_SourceAndField}'");
             }
         }
-        else if (columnInfo.DrataliaDataType == DrataliaDataTypes.Time || columnInfo.DrataliaDataType == DrataliaDataTypes.TimeMilliSecond)
+        else if (columnInfo.DrataliaDataType == DrataliaDataTypes.TIME)
         {
             if (DateTime.TryParse(value, cultureInfo, System.Globalization.DateTimeStyles.None, out DateTime dateTimeValue)
                 || DateTime.TryParseExact(value, _timeFormats, System.Globalization.CultureInfo.InvariantCulture, System.Globalization.DateTimeStyles.None, out dateTimeValue))
