@@ -605,6 +605,54 @@ namespace Excel.GartaZo
         System.Threading.Tasks.Task<BICoreModels.ServiceModels.SetServerCredentialsResponse> SetServerCredentialsAsync(BICoreModels.ServiceModels.SetServerCredentialsRequest request, System.Threading.CancellationToken cancellationToken = default);
     }
 
+    /// <summary>Environments and data sources the user is authorized for</summary>
+    public interface IDrataliaExcelEnvironmentClient
+    {
+        /// <returns>The environments of the central point that the user may use, with their data sources</returns>
+        BICoreModels.ServiceModels.LoadUserAuthorizedEnvironmentsResponse LoadUserAuthorizedEnvironments();
+
+        /// <returns>The environments of the central point that the user may use, with their data sources</returns>
+        System.Threading.Tasks.Task<BICoreModels.ServiceModels.LoadUserAuthorizedEnvironmentsResponse> LoadUserAuthorizedEnvironmentsAsync(System.Threading.CancellationToken cancellationToken = default);
+
+        /// <param name="dataSourceId">Id of the data source</param>
+        /// <returns>The user's environments that hold this data source</returns>
+        BICoreModels.ServiceModels.GetEnvironmentsByDataSourceIDResponse GetEnvironmentsByDataSourceID(string dataSourceId);
+
+        /// <param name="dataSourceId">Id of the data source</param>
+        /// <returns>The user's environments that hold this data source</returns>
+        System.Threading.Tasks.Task<BICoreModels.ServiceModels.GetEnvironmentsByDataSourceIDResponse> GetEnvironmentsByDataSourceIDAsync(string dataSourceId, System.Threading.CancellationToken cancellationToken = default);
+    }
+
+    /// <summary>Reporting trees and their nodes</summary>
+    public interface IDrataliaExcelReportingTreeClient
+    {
+        /// <returns>The reporting trees the user may use</returns>
+        BICoreModels.ServiceModels.GetAllReportingTreesResponse GetAllReportingTrees();
+
+        /// <returns>The reporting trees the user may use</returns>
+        System.Threading.Tasks.Task<BICoreModels.ServiceModels.GetAllReportingTreesResponse> GetAllReportingTreesAsync(System.Threading.CancellationToken cancellationToken = default);
+
+        /// <param name="reportingTreeId">Id of the reporting tree</param>
+        /// <returns>The nodes of the tree with their filter values</returns>
+        BICoreModels.ServiceModels.GetReportingTreeNodesResponse GetReportingTreeNodes(string reportingTreeId);
+
+        /// <param name="reportingTreeId">Id of the reporting tree</param>
+        /// <returns>The nodes of the tree with their filter values</returns>
+        System.Threading.Tasks.Task<BICoreModels.ServiceModels.GetReportingTreeNodesResponse> GetReportingTreeNodesAsync(string reportingTreeId, System.Threading.CancellationToken cancellationToken = default);
+    }
+
+    /// <summary>Views built on a process</summary>
+    public interface IDrataliaExcelViewClient
+    {
+        /// <param name="processId">Id of the process</param>
+        /// <returns>The views of the process that are published for the user</returns>
+        BICoreModels.ServiceModels.LoadDrataliaViewsByProcessResponse LoadDrataliaViewsByProcess(string processId);
+
+        /// <param name="processId">Id of the process</param>
+        /// <returns>The views of the process that are published for the user</returns>
+        System.Threading.Tasks.Task<BICoreModels.ServiceModels.LoadDrataliaViewsByProcessResponse> LoadDrataliaViewsByProcessAsync(string processId, System.Threading.CancellationToken cancellationToken = default);
+    }
+
 }
 
 #pragma warning restore 1591
