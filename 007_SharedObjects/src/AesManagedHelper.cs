@@ -31,5 +31,30 @@ namespace Shared.Objects
 
             return Convert.ToBase64String(Encoding.UTF8.GetBytes(strIVandKey));
         }
+
+        /// <summary>
+        /// Decrypts Base64 cipher text with a key in the form GenerateKey gives (Base64 of "IV,Key")
+        /// and returns the UTF-8 text. A key in any other form throws FormatException.
+        /// </summary>
+        public static string Decrypt(string cipherText, string key)
+        {
+            string[] ivAndKey = Encoding.UTF8.GetString(Convert.FromBase64String(key)).Split(',');
+            if (ivAndKey.Length != 2)
+            {
+                throw new FormatException("The key is not in the form \"IV,Key\".");
+            }
+
+            using var myAes = new AesManaged
+            {
+                BlockSize = 128,
+                Mode = CipherMode.CBC,
+                Padding = PaddingMode.PKCS7,
+                IV = Convert.FromBase64String(ivAndKey[0]),
+                Key = Convert.FromBase64String(ivAndKey[1])
+            };
+            using var decryptor = myAes.CreateDecryptor();
+            byte[] cipherBytes = Convert.FromBase64String(cipherText);
+            return Encoding.UTF8.GetString(decryptor.TransformFinalBlock(cipherBytes, 0, cipherBytes.Length));
+        }
     }
 }

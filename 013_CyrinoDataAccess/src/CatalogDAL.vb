@@ -285,7 +285,7 @@ Public Class CatalogDAL : Inherits BaseDAL
     ''' "AccountBalanceByDimensions".
     ''' </summary>
     Private Function IsSageIntacctRealTimeStoredProcedureModel(catInfo As CatalogInfo) As Boolean
-        Dim isSageIntacctModel = catInfo?.DataSourceType = DataSourceType.SageIntacct
+        Dim isSageIntacctModel = catInfo?.DataSourceType = DataSourceType.SAGE_INTACCT
         Dim hasStoredProcedure = catInfo?.CatalogProcess?.ProcessSQLFrom?.Contains("AccountBalanceByDimensions")
         Return isSageIntacctModel AndAlso hasStoredProcedure
     End Function

@@ -74,7 +74,7 @@ Public Class CentralPointDAL : Inherits BaseDAL
         Return request.CanIUseTheProductResult
     End Function
 
-    Public Function PostConnectEviction(ByRef eventEntity As Interfaces.IDrataliaTraceEvent) As Boolean
+    Public Function PostConnectEviction(ByRef eventEntity As BICoreModels.Interfaces.IDrataliaTraceEvent) As Boolean
         Dim request = centralPointClient.PostConnectEviction()
         eventEntity = request.EventEntity
         Return request.PostConnectionEvictionResult
@@ -91,7 +91,7 @@ Public Class CentralPointDAL : Inherits BaseDAL
         eventEntity = dataAccessClient.SetServerCredentials(setServerCredentialsRequest).EventEntity
     End Sub
 
-    Public Function LogoutConcurrentUser(ByVal loginToken As String, ByVal preserveRememberMe As Boolean, ByRef eventEntity As Interfaces.IDrataliaTraceEvent) As Boolean
+    Public Function LogoutConcurrentUser(ByVal loginToken As String, ByVal preserveRememberMe As Boolean, ByRef eventEntity As BICoreModels.Interfaces.IDrataliaTraceEvent) As Boolean
 
         Dim logoutRequest As New LogoutRequest With {.LoginToken = loginToken,
                                                      .PreserveRememberMe = preserveRememberMe}
@@ -129,7 +129,7 @@ Public Class CentralPointDAL : Inherits BaseDAL
     End Sub
 
     Public Function ChangePassword(ByVal username As String, ByVal oldPassword As String, ByVal newPassword As String,
-                                   ByRef passwordChangeError As String, ByRef eventEntity As Interfaces.IDrataliaTraceEvent) As Boolean
+                                   ByRef passwordChangeError As String, ByRef eventEntity As BICoreModels.Interfaces.IDrataliaTraceEvent) As Boolean
 
         ' The token comes from the base class's loginToken rather than a parameter, so the request
         ' carries the current session's token.
@@ -147,9 +147,9 @@ Public Class CentralPointDAL : Inherits BaseDAL
     ''' </summary>
     Public Sub SetCredentialKeepMe(ByVal token As String, ByVal domain As String, ByVal cpPath As String, ByVal language As String)
         Dim userSettingsManager = serviceManager.GetService(Of IUserSettingsManager)
-        userSettingsManager.StoreSetting(UserSettingTypes.RememberMeToken, token)
-        userSettingsManager.StoreSetting(UserSettingTypes.CentralPointPath, cpPath)
-        userSettingsManager.StoreSetting(UserSettingTypes.Domain, domain)
+        userSettingsManager.StoreSetting(UserSettingTypes.Token, token)
+        userSettingsManager.StoreSetting(UserSettingTypes.KeepMeCpPath, cpPath)
+        userSettingsManager.StoreSetting(UserSettingTypes.KeepMeSignDomain, domain)
         userSettingsManager.StoreSetting(UserSettingTypes.Language, language)
     End Sub
     ''' <summary>
@@ -162,11 +162,11 @@ Public Class CentralPointDAL : Inherits BaseDAL
         If serviceManager IsNot Nothing Then
             Try
                 Dim userSettingsManager = serviceManager.GetService(Of IUserSettingsManager)
-                If userSettingsManager.GetSetting(UserSettingTypes.RememberMeToken) IsNot Nothing Then
-                    token = userSettingsManager.GetSetting(UserSettingTypes.RememberMeToken)
+                If userSettingsManager.GetSetting(UserSettingTypes.Token) IsNot Nothing Then
+                    token = userSettingsManager.GetSetting(UserSettingTypes.Token)
                 End If
-                If userSettingsManager.GetSetting(UserSettingTypes.CentralPointPath) IsNot Nothing Then
-                    cpPath = userSettingsManager.GetSetting(UserSettingTypes.CentralPointPath)
+                If userSettingsManager.GetSetting(UserSettingTypes.KeepMeCpPath) IsNot Nothing Then
+                    cpPath = userSettingsManager.GetSetting(UserSettingTypes.KeepMeCpPath)
                 End If
 
                 If userSettingsManager.GetSetting(UserSettingTypes.Language) IsNot Nothing Then
@@ -204,7 +204,7 @@ Public Class CentralPointDAL : Inherits BaseDAL
     ''' server grants outside the list are ignored. When the call reports failure, the dictionary is
     ''' empty rather than all False.
     ''' </summary>
-    Public Function GetAddinPermissions(ByRef eventEntity As Interfaces.IDrataliaTraceEvent) As Dictionary(Of String, Boolean)
+    Public Function GetAddinPermissions(ByRef eventEntity As BICoreModels.Interfaces.IDrataliaTraceEvent) As Dictionary(Of String, Boolean)
 
         'Permissions.FORMULA_WIZARD string = FORMULA_WIZARD in excel add-in
         Dim permissions = New Dictionary(Of String, Boolean)

@@ -301,10 +301,10 @@ Public Class ProcessDAL
                 .VariableSyntax = [processVar].Syntax
             }
 
-            ' Only the Select subtype becomes an Excel variable. Every other subtype is
+            ' Only the CONSTANT subtype becomes a constant variable. Every other subtype is
             ' treated as a script variable.
             Select Case [processVar].VariableSubType
-                Case VariableSubType.Select
+                Case VariableSubType.CONSTANT
                     var.VariableType = VariableInfo.VariableTypeEnum.Constant
                 Case Else
                     var.VariableType = VariableInfo.VariableTypeEnum.VBScript
@@ -658,9 +658,9 @@ Public Class ProcessDAL
                     Return SqlDbType.Float
                 End If
                 Return SqlDbType.Int
-            Case DrataliaDataTypes.Text
+            Case DrataliaDataTypes.CHAR
                 Return SqlDbType.NVarChar
-            Case DrataliaDataTypes.Code
+            Case DrataliaDataTypes.INTEGER
                 Return SqlDbType.Int
             ' All date and time kinds, including Year and YearMonth, map to DateTime.
             Case DrataliaDataTypes.DateTime, DrataliaDataTypes.Date

@@ -19,8 +19,8 @@ Public Class ReportingTreeDAL
         oReportingTree.Description = reportingTree.Description
         oReportingTree.Filters = New List(Of Info.ReportingTreeFilterInfo)
 
-        For Each filter In reportingTree.Filters
-            oReportingTree.Filters.Add(New Info.ReportingTreeFilterInfo(filter.Id, filter.GlobalParameter))
+        For Each treeFilter In reportingTree.Filters
+            oReportingTree.Filters.Add(New Info.ReportingTreeFilterInfo(treeFilter.Id, treeFilter.GlobalParameter))
         Next
 
         Return oReportingTree

@@ -23,8 +23,8 @@ Public Class ReportingTreeNodeDAL
         oReportingTree.IsDistributable = reportingTreeNode.IsDistributable
 
         Dim filters As New List(Of Info.ReportingTreeNodeFilterInfo)
-        For Each filter In reportingTreeNode.FilterValues
-            filters.Add(New Info.ReportingTreeNodeFilterInfo(filter.FilterId, filter.Value))
+        For Each nodeFilter In reportingTreeNode.FilterValues
+            filters.Add(New Info.ReportingTreeNodeFilterInfo(nodeFilter.FilterId, nodeFilter.Value))
         Next
 
         oReportingTree.Filters = filters

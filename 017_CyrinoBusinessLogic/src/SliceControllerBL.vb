@@ -99,6 +99,13 @@ Imports Dratalia.Interfaces
     End Function
 
     ''' <summary>
+    ''' The slices of the cube without their cube or parent slice.
+    ''' </summary>
+    Public Function GetAllObjectsAsList(ByVal cubeID As String, ByVal loginToken As String) As List(Of Info.SliceControllerInfo)
+        Return Me.GetAllObjectsAsList(cubeID, loginToken, False, False)
+    End Function
+
+    ''' <summary>
     ''' The parent covers the child when, at each of the 128 positions, its byte is not below the
     ''' child's. With "0" and "1" characters, that means every level set in the child is also set in
     ''' the parent.

@@ -17,6 +17,10 @@ namespace BICoreModels
         TIMEOFFSET,
         DATETIME,
         DATETIMEOFFSET,
-        GEOGRAPHY
+        GEOGRAPHY,
+        // Partial dates that 013 ProcessDAL maps to DateTime.
+        YEAR,
+        YEARMONTH,
+        YEARMONTHDAY
     }
 }

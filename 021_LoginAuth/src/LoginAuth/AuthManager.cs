@@ -99,7 +99,7 @@ namespace LoginAuth
             {
                 return new OAuth2LoginService(provider.Id, cpPath);
             }
-            else if (provider.ServiceType == AuthenticationServiceType.SAML2_0)
+            else if (provider.ServiceType == AuthenticationServiceType.SAML2)
             {
                 return new SAML2LoginService(provider.Id, cpPath);
             }

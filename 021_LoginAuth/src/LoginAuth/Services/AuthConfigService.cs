@@ -22,7 +22,7 @@ namespace LoginAuth.Services
                     if (serviceConfig.ServiceType == AuthenticationServiceType.OAuth2_0)
                     {
                         var oauthModel = serviceConfig as OAuthServiceViewModel;
-                        var decryptedSecret = AesManager.AesManagedHelper.Decrypt(oauthModel.ClientSecret, Dratalia.Utils.Encryption.EncryptSettings.KEY);
+                        var decryptedSecret = Shared.Objects.AesManagedHelper.Decrypt(oauthModel.ClientSecret, Dratalia.Utils.Encryption.EncryptSettings.KEY);
                         oauthModel.ClientSecret = decryptedSecret;
                     }
                     else

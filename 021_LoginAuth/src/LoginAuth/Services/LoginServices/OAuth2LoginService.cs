@@ -80,7 +80,7 @@ namespace LoginAuth.Services.LoginServices
         {
             ct.ThrowIfCancellationRequested();
             string authorizationUrl = AuthorizationService.GetAuthorizationEndpointRequestUrl(
-                new AuthFlow { RequestType = RequestTypes.Request }.AddRequest(authRequestParameters)
+                new AuthFlow { RequestType = RequestTypes.AuthorizationCode }.AddRequest(authRequestParameters)
             );
             if (string.IsNullOrWhiteSpace(authorizationUrl))
             {
@@ -93,7 +93,7 @@ namespace LoginAuth.Services.LoginServices
             LogHelpers.LogInformation(authRequestParameters.ServiceId, authRequestParameters.CentralPointHash, "Redirecting to the oauth provider");
 
             _authListener.ListenOnUrl(authRequestParameters.RedirectUri);
-            Process.Start(authorizationUrl);
+            BrowserHelper.OpenUrl(authorizationUrl);
             return await _authListener.GetContextAsync(ct);
         }
 
@@ -103,7 +103,7 @@ namespace LoginAuth.Services.LoginServices
             LogHelpers.LogInformation(authRequestParameters.ServiceId, authRequestParameters.CentralPointHash, "Sending request to get the access token");
 
             var processedAuthRequestParameters = authRequestParameters.Clone();
-            processedAuthRequestParameters.RequestType = RequestTypes.Request;
+            processedAuthRequestParameters.RequestType = RequestTypes.AuthorizationCode;
             processedAuthRequestParameters.ResponseMode = "form_post";
             processedAuthRequestParameters.AuthorizationCode = authorizationCode;
             var response = await AuthorizationService.HandleAuthorizationCodeResponseAsync(

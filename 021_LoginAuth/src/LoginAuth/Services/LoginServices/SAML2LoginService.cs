@@ -97,7 +97,7 @@ namespace LoginAuth.Services.LoginServices
                 throw new LoginException(SharedResourceManager.GetString("STR_EXCEL_ADDIN_CALLBACK_REQUIRED"));
             }
             string authorizationUrl = SAML2ServiceHelper.Saml2ServiceHelper.GetSaml2RedirectBinding(
-                new AuthFlow { RequestType = RequestTypes.Request }.AddRequest(authRequestParameters),
+                new AuthFlow { RequestType = RequestTypes.AuthorizationCode }.AddRequest(authRequestParameters),
                 addinCallbackUrl
             ).RedirectLocation.AbsoluteUri;
             if (string.IsNullOrWhiteSpace(authorizationUrl))
@@ -111,7 +111,7 @@ namespace LoginAuth.Services.LoginServices
             LogHelpers.LogInformation(authRequestParameters.ServiceId, authRequestParameters.CentralPointPath, "Redirecting to the SAML2 login provider");
 
             _authListener.ListenOnUrl(addinCallbackUrl);
-            Process.Start(authorizationUrl);
+            BrowserHelper.OpenUrl(authorizationUrl);
             return await _authListener.GetContextAsync(ct);
         }
 
