@@ -32,6 +32,7 @@ Public MustInherit Class BaseDAL
     Protected ReadOnly environmentClient As IDrataliaExcelEnvironmentClient = New DrataliaExcelEnvironmentClient()
     Protected ReadOnly reportingTreeClient As IDrataliaExcelReportingTreeClient = New DrataliaExcelReportingTreeClient()
     Protected ReadOnly viewClient As IDrataliaExcelViewClient = New DrataliaExcelViewClient()
+    Protected ReadOnly appLinkClient As IDrataliaExcelAppLinkClient = New DrataliaExcelAppLinkClient()
 
     Public Sub New(ByVal serviceManager As IServiceManager)
         _serviceManager = serviceManager

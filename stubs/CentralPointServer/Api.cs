@@ -486,6 +486,8 @@ namespace CentralPointServer
             : new LoadDrataliaViewsByProcessResponse(_store.Views.Where(v => v.ProcessId == r.ProcessId && (string.IsNullOrEmpty(v.PublishFor)
                 || string.Equals(v.PublishFor, Me.User.UserName, StringComparison.OrdinalIgnoreCase) || (Me.User.Groups?.Contains(v.PublishFor) ?? false))).ToArray(), Ok());
 
+        public LoadAppLinksResponse LoadAppLinks(LoadAppLinksRequest r) => new LoadAppLinksResponse(true, _store.AppLinks.ToArray(), Ok());
+
         // ---- Helpers ------------------------------------------------------------------------------
 
         private static string NewToken()

@@ -44,6 +44,7 @@ namespace CentralPointServer
         public List<ReportingTreeViewModel> ReportingTrees { get; set; } = new List<ReportingTreeViewModel>();
         public List<ReportingTreeNodeViewModel> ReportingTreeNodes { get; set; } = new List<ReportingTreeNodeViewModel>();
         public List<ViewEntity> Views { get; set; } = new List<ViewEntity>();
+        public List<AppLinkEntity> AppLinks { get; set; } = new List<AppLinkEntity>();
         public List<BaseAuthServiceViewModel> AuthServices { get; set; } = new List<BaseAuthServiceViewModel>();
 
         public static Store Load(string path) => JsonConvert.DeserializeObject<Store>(File.ReadAllText(path), DataSettings);

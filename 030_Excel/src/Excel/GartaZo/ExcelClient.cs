@@ -653,6 +653,12 @@ namespace Excel.GartaZo
         System.Threading.Tasks.Task<BICoreModels.ServiceModels.LoadDrataliaViewsByProcessResponse> LoadDrataliaViewsByProcessAsync(string processId, System.Threading.CancellationToken cancellationToken = default);
     }
 
+    public interface IDrataliaExcelAppLinkClient
+    {
+        /// <returns>The app links of the central point</returns>
+        BICoreModels.ServiceModels.LoadAppLinksResponse LoadAppLinks();
+    }
+
 }
 
 #pragma warning restore 1591

@@ -258,4 +258,11 @@ namespace Excel.GartaZo
         public LoadDrataliaViewsByProcessResponse LoadDrataliaViewsByProcess(string processId) => Post<LoadDrataliaViewsByProcessResponse>(new LoadDrataliaViewsByProcessRequest(Token, processId));
         public Task<LoadDrataliaViewsByProcessResponse> LoadDrataliaViewsByProcessAsync(string processId, CancellationToken cancellationToken = default) => PostAsync<LoadDrataliaViewsByProcessResponse>(new LoadDrataliaViewsByProcessRequest(Token, processId), cancellationToken);
     }
+
+    public class DrataliaExcelAppLinkClient : GartaZoClientBase, IDrataliaExcelAppLinkClient
+    {
+        public DrataliaExcelAppLinkClient() : base("AppLink") { }
+
+        public LoadAppLinksResponse LoadAppLinks() => Post<LoadAppLinksResponse>(new LoadAppLinksRequest(Token));
+    }
 }
