@@ -42,7 +42,7 @@ Public Class QryService
         ' by its group type.
         indent &= vbTab
         If filter.Type = BICoreModels.QueryFilterType.Group Then
-            If filter.Children.All(Function(x) x.Type = BICoreModels.QueryFilterType.Item) Then
+            If filter.Children.All(Function(x) x.Type = BICoreModels.QueryFilterType.Filter) Then
                 Return $"{indent}{String.Join($" {filter.GroupType} ", filter.Children.Select(Function(x) GetFilterString(x, "", "")))}{Environment.NewLine}"
             Else
                 Dim sb1 As String = $"{indent}{filter.GroupType}{Environment.NewLine}"
@@ -51,7 +51,7 @@ Public Class QryService
                 Next
                 Return sb1
             End If
-        ElseIf filter.Type = BICoreModels.QueryFilterType.Item Then
+        ElseIf filter.Type = BICoreModels.QueryFilterType.Filter Then
             Return GetFilterString(filter, indent, Environment.NewLine)
         End If
         ' Any filter type other than Group or Item is logged as UNKNOWN rather than throwing.

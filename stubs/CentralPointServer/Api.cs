@@ -112,6 +112,7 @@ namespace CentralPointServer
             if (found)
             {
                 _sessions.Remove(token);
+                SignalR.ForceDisconnect(token);
                 foreach (var cursor in _cursors.Where(c => c.Value.Session == token).ToList())
                     _cursors.Remove(cursor.Key);
                 if (!r.PreserveRememberMe)
@@ -176,6 +177,7 @@ namespace CentralPointServer
             var evicted = _sessions.Values.Where(s => s.User == Me && s != _session).ToList();
             foreach (var session in evicted)
                 _sessions.Remove(session.Token);
+            evicted.ForEach(s => SignalR.ForceDisconnect(s.Token));
             return new PostConnectionEvictionResponse
             {
                 PostConnectionEvictionResult = true,

@@ -5,6 +5,7 @@
 // login and checks it on every call (Authorization: Bearer), filters lists by the user's rights, runs
 // each QueryAggregateModel over the rows and hands the result out in batches. Its licence answers
 // always refuse. State (sessions, changed passwords, cursors) lives as long as the process.
+// Its SignalR side answers under /signalr/ (SignalR.cs).
 // Start: mono CentralPointServer.exe <port> [data.json]   (listens on 127.0.0.1 only)
 using System;
 using System.IO;
@@ -36,6 +37,11 @@ namespace CentralPointServer
 
         private static void Serve(Api api, HttpListenerContext context)
         {
+            if (context.Request.Url.AbsolutePath.StartsWith("/signalr/"))
+            {
+                SignalR.Serve(api, context);
+                return;
+            }
             var status = 200;
             object result;
             try
