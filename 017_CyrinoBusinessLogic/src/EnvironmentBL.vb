@@ -20,12 +20,13 @@ Public Class EnvironmentBL
 
     ''' <summary>
     ''' Keyed by environment ID. Nothing when the user has no environment; that answer is not kept.
+    ''' Each caller gets its own copy of the dictionary, which it may clear.
     ''' </summary>
     Public Function GetAllObjects() As Dictionary(Of String, EnvironmentInfo)
         If _environments Is Nothing Then
             _environments = _dal.GetAllObjects()
         End If
-        Return _environments
+        Return If(_environments Is Nothing, Nothing, New Dictionary(Of String, EnvironmentInfo)(_environments))
     End Function
 
     ''' <summary>

@@ -54,7 +54,7 @@ Partial Public Class Functions
                         ' RefreshExcelFormulas is not read and the result is False.
                         Return DrataliaCacheResetAll() AndAlso resetForm.RefreshExcelFormulas
 
-                    ElseIf resetForm.CacheTypeToClear = ManualCacheReset.ClearCacheTypes.SpecificProcess Then
+                    ElseIf resetForm.CacheTypeToClear = ManualCacheReset.ClearCacheTypes.ProcessData Then
 
                         Dim ok As Boolean = True
                         ' When both selections are "-1", every entry in the lists is

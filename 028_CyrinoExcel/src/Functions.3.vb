@@ -1,6 +1,5 @@
 Imports System.Data.SqlClient
 Imports System.Text
-Imports System.Web
 Imports System.Windows.Forms
 Imports BICoreModels
 Imports BICoreModels.BusinessEntities
@@ -32,7 +31,29 @@ Partial Public Class Functions
         AddHandler SessionVariables.WSClient.OnMaxRetriesReached, AddressOf OnMaxRetriesReached
         SessionVariables.WSClient.[On]("ForceDisconnect", AddressOf OnForceDisconnect)
         Task.Run(Async Function()
+                     Await SessionVariables.WSClient.SafeStart()
+                     Await SessionVariables.WSClient.Authenticate()
                  End Function)
+    End Sub
+
+    ''' <summary>
+    ''' The server ended this session: the user was evicted by a sign-in elsewhere or logged out
+    ''' there. The live connection is stopped and the next call signs in again.
+    ''' </summary>
+    Private Sub OnForceDisconnect()
+        _logger.LogWarning("The server ended the session ({Event}).", "ForceDisconnect")
+        GartaZosConfiguration.RequireInit = True
+        Dim client As SignalRClient = SessionVariables.WSClient
+        ' Stopped off the connection's own thread, which is the one raising this event.
+        Task.Run(Sub() client?.SafeStop(True))
+    End Sub
+
+    ''' <summary>
+    ''' The live connection was lost and every reconnection attempt failed; the add-in goes on
+    ''' without it.
+    ''' </summary>
+    Private Sub OnMaxRetriesReached(sender As Object, e As RetryEventArgs)
+        _logger.LogError("The live connection to the server was lost and could not be restored.")
     End Sub
 
     Private Function IsAuthenticated() As Boolean

@@ -244,7 +244,7 @@ Partial Public Class Functions
                         If column.SortOrderForPrompt = Nothing Then Continue For
                         Dim direction As BICoreModels.QueryOrderByDirection = Nothing
                         If column.SortOrderForPrompt = BICoreModels.SortOrder.Desc Then
-                            direction = BICoreModels.QueryOrderByDirection.Desc
+                            direction = BICoreModels.QueryOrderByDirection.Descending
                         End If
                         queryModel.OrderBy.Add(New BICoreModels.BusinessEntities.QueryOrderByModel(direction, column.FieldKeyInScript, Nothing))
                     Next

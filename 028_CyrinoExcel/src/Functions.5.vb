@@ -52,7 +52,7 @@ Partial Public Class Functions
                 ' with key "Amount" must appear as "Sales__Amount". Any unmatched column aborts
                 ' the whole recordset.
                 Dim currentColumn As ColumnInfo =
-                    catInfo.CatalogProcess.ProcessColumns.Find(Function(x) x.ClassName & "__" & x.FieldKeyInScript = currCol.ColumnName)
+                    catInfo.CatalogProcess.ProcessColumns.Find(Function(x) x.ColumnSource & "__" & x.FieldKeyInScript = currCol.ColumnName)
                 If currentColumn Is Nothing Then
                     Throw New Exception("Column " & currCol.ColumnName & " not found in catalog process")
                 End If
@@ -69,7 +69,7 @@ Partial Public Class Functions
 
                 ' Pivot tables over the data warehouse get underscores in place of spaces in field
                 ' names.
-                If isPivotTable AndAlso catInfo.DataSourceType = DataSourceType.DataWarehouse Then currColumnName = currColumnName.Replace(" ", "_")
+                If isPivotTable AndAlso catInfo.DataSourceType = DataSourceType.AZURE_SQL_DATA_WAREHOUSE Then currColumnName = currColumnName.Replace(" ", "_")
 
                 ' Names are deduplicated case-insensitively through the lowercased list. "Amount"
                 ' then "amount" gives "amount (1)", and a third gives "Amount (2)". Each suffixed
@@ -90,7 +90,7 @@ Partial Public Class Functions
                     fields(fields.Count - 1).Attributes = ADODB.FieldAttributeEnum.adFldIsNullable
                 End If
 
-                If currCol.JSType <> JavaScriptType.Text Then
+                If currCol.JSType <> JavaScriptType.String Then
                     ' CByte throws for values above 255 or below 0, which aborts preparation of
                     ' the recordset.
                     fields(fields.Count - 1).Precision = CByte(currCol.Precision)
@@ -127,7 +127,7 @@ Partial Public Class Functions
                     adodbType = ADODB.DataTypeEnum.adInteger
                 End If
 
-            Case JavaScriptType.Text
+            Case JavaScriptType.String
                 ' Text and Boolean become adVariant. Their values fall to Case Else in the value
                 ' conversion and are stored as trimmed strings.
                 adodbType = ADODB.DataTypeEnum.adVariant
@@ -159,25 +159,25 @@ Partial Public Class Functions
 
             ' A Decimal with precision above 0 becomes adDouble; with precision 0 it becomes
             ' adInteger.
-            Case DrataliaDataTypes.Decimal
+            Case DrataliaDataTypes.NUMERIC
                 If precision > 0 Then
                     adodbType = ADODB.DataTypeEnum.adDouble
                 Else
                     adodbType = ADODB.DataTypeEnum.adInteger
                 End If
-            Case DrataliaDataTypes.Text
+            Case DrataliaDataTypes.CHAR
                 adodbType = ADODB.DataTypeEnum.adVariant
             Case DrataliaDataTypes.Integer
                 adodbType = ADODB.DataTypeEnum.adInteger
             Case DrataliaDataTypes.Date
                 adodbType = ADODB.DataTypeEnum.adDate
-            Case DrataliaDataTypes.YearDate
+            Case DrataliaDataTypes.YEAR
                 adodbType = ADODB.DataTypeEnum.adDate
             Case DrataliaDataTypes.YearMonth
                 adodbType = ADODB.DataTypeEnum.adDate
             Case DrataliaDataTypes.Time
                 adodbType = ADODB.DataTypeEnum.adDBTime
-            Case DrataliaDataTypes.TimeInTicks
+            Case DrataliaDataTypes.TIMEOFFSET
                 adodbType = ADODB.DataTypeEnum.adDBTime
             Case Else
                 adodbType = ADODB.DataTypeEnum.adVariant

@@ -118,7 +118,7 @@ Partial Public Class Functions
     ''' </summary>
     Private Function FormatHeader(value As String, dataSourceType As BICoreModels.DataSourceType) As String
         Dim sb As New System.Text.StringBuilder()
-        If dataSourceType <> BICoreModels.DataSourceType.SpreadSheet Then
+        If dataSourceType <> BICoreModels.DataSourceType.ODBC_EXCEL Then
             Dim normalizedString As String = value.Replace(" ", "_").Normalize(System.Text.NormalizationForm.FormD)
             For i As Integer = 0 To normalizedString.Length - 1
                 Dim c = normalizedString(i)

@@ -252,8 +252,8 @@ Partial Public Class Functions
             End If
 
             Dim dataSource As New BICoreModels.BusinessEntities.DataSourceEntity()
-            dataSource.DataSourceType = BICoreModels.DataSourceType.Dratalia
-            dataSource.FieldDelimiter = BICoreModels.FieldDelimiter.Square
+            dataSource.DataSourceType = BICoreModels.DataSourceType.SQLSERVER
+            dataSource.FieldDelimiter = BICoreModels.FieldDelimiter.Brackets
             l_catalog = CatalogBL.Instance.GetSingleObject(catalogProcessId, environmentId).CatalogProcess
             Dim l_processVersion As Integer = l_catalog.ProcessCube.Version
 
@@ -271,7 +271,7 @@ Partial Public Class Functions
                         Dim allDimensionsFromTheCube = dimensionBL.GetAllDimensionsByCubeId(l_catalog.ProcessCube.CubeID)
                         If allDimensionsFromTheCube IsNot Nothing Then
                             Dim dimensionsForCurrentSliceId = (From x In currentSliceViewModel.DimensionsSelected Select x.DimensionID).ToList()
-                            _dimensionForCube = allDimensionsFromTheCube.Where(Function(x) dimensionsForCurrentSliceId.Contains(x.DimensionId)).ToList
+                            _dimensionForCube = allDimensionsFromTheCube.Where(Function(x) dimensionsForCurrentSliceId.Contains(x.ID)).ToList
                         End If
                     End If
                 End If

@@ -159,7 +159,7 @@ Partial Public Class Functions
         SetupLogger()
 
         Dim usm As IUserSettingsManager = SessionVariables.ServiceManager.GetService(Of IUserSettingsManager)()
-        Dim setting As String = usm.GetSetting(UserSettingTypes.LanguageCulture)
+        Dim setting As String = usm.GetSetting(UserSettingTypes.Language)
 
         ' Without a stored language, resources fall back to English.
         If setting Is Nothing Then
@@ -436,6 +436,14 @@ Partial Public Class Functions
                 _initialized = True
                 SetLoginContext(token, centralPoint, username, Nothing, user.ID, _productID, Nothing)
                 Thread.CurrentThread.CurrentCulture = CultureSettings.CaltetixDefaultCulture
+                ' As in Init: UserID must be set before the environment and catalog lists are filled.
+                SessionVariables.UserID = user.ID
+                _slcBL = New SliceControllerBL(SessionVariables.ServiceManager)
+                ' The user's rights, loaded as after the login window (IsAuthenticated2).
+                Dim sec As New Security2BL(SessionVariables.ServiceManager)
+                _availableProcessesForUser = sec.GetProcessesAvailableToUser()
+                _isSecurityOfficer = sec.IsSecurityOfficer(_isUserDomain)
+                _permissions = centralPointBl.GetAddinPermissions()
                 FillEnvironmentList()
                 FillCatalogList()
                 _logger.LogInformation("AuthenticateWithToken - Success.")
@@ -460,7 +468,7 @@ Partial Public Class Functions
         If Init() Then
             Dim result = If(SessionVariables.IsSage, "https://onlinehelp.partner.example", "https://onlinehelp.vendor.example")
             Dim drataliaVersion = GetDrataliaVersionForExcelAddin()
-            Dim currentUserCulture = SessionVariables.ServiceManager.GetService(Of IUserSettingsManager)().GetSetting(UserSettingTypes.LanguageCulture)
+            Dim currentUserCulture = SessionVariables.ServiceManager.GetService(Of IUserSettingsManager)().GetSetting(UserSettingTypes.Language)
             ' If no culture is stored, the null-conditional yields Nothing, which If treats as
             ' False. Any culture name containing "fr", such as "fr-CA", selects the French pages.
             If currentUserCulture?.ToLowerInvariant()?.Contains("fr") Then

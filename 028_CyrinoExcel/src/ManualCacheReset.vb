@@ -52,7 +52,7 @@ Friend Class ManualCacheReset
         ' the prompt, or any other OK press, resets it to 0.
         If _secretResetAll = 100 And rdoCachedProcessData.Checked And cboReference.SelectedIndex = -1 Then
             ' Button2 makes No the default, so pressing Enter does not clear everything.
-            If MessageBox.Show("Clear the entire cache?", "Secret Cache Clearing", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = Windows.Forms.DialogResult.Yes Then
+            If MessageBox.Show("Clear the entire cache?", "Secret Cache Clearing", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2, CType(0, MessageBoxOptions)) = Windows.Forms.DialogResult.Yes Then
                 DialogResult = Windows.Forms.DialogResult.OK
                 Exit Sub
             End If
