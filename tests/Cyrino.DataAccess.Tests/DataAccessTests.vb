@@ -1,7 +1,4 @@
-Imports System.Diagnostics
 Imports System.IO
-Imports System.Net
-Imports System.Net.Sockets
 Imports System.Windows.Forms
 Imports BICoreModels.BusinessEntities
 Imports BICoreModels.ServiceModels
@@ -16,57 +13,38 @@ Imports Xunit
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 ''' <summary>
-''' Runs the server stand-in on a free local port with its data, where the budget process 102 gets
-''' 25,000 more rows so that a query result comes in several batches of 10,000.
+''' Runs the server stand-in with its data, where the budget process 102 gets 25,000 more rows so
+''' that a query result comes in several batches of 10,000.
 ''' </summary>
-Public Class CentralPointServerFixture
-    Implements IDisposable
+Public Class BudgetServerFixture
+    Inherits CentralPointServerFixture
 
-    Private ReadOnly _server As Process
+    Private Shared _dataFile As String
 
     Public Sub New()
-        Dim folder = AppDomain.CurrentDomain.BaseDirectory
-        Dim data = JObject.Parse(File.ReadAllText(Path.Combine(folder, "centralpoint.json")))
+        MyBase.New(WriteBudgetData())
+        File.Delete(_dataFile)
+    End Sub
+
+    Private Shared Function WriteBudgetData() As String
+        Dim data = JObject.Parse(File.ReadAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "centralpoint.json")))
         Dim budget = CType(data("Rows")("102"), JArray)
         For i = 1 To 25000
             budget.Add(New JObject From {{"B.Account", (7000 + i).ToString()}, {"B.Planned", "1"}})
         Next
-        Dim dataFile = Path.Combine(Path.GetTempPath(), "centralpoint-" & Guid.NewGuid().ToString("N") & ".json")
-        File.WriteAllText(dataFile, data.ToString())
-
-        Dim listener As New TcpListener(IPAddress.Loopback, 0)
-        listener.Start()
-        Dim port = CType(listener.LocalEndpoint, IPEndPoint).Port
-        listener.Stop()
-
-        Dim exe = Path.Combine(folder, "CentralPointServer.exe")
-        Dim isWindows = Environment.OSVersion.Platform = PlatformID.Win32NT
-        _server = Process.Start(New ProcessStartInfo(If(isWindows, exe, "mono"), If(isWindows, "", """" & exe & """ ") & port & " """ & dataFile & """") With {
-            .UseShellExecute = False, .RedirectStandardOutput = True, .CreateNoWindow = True})
-        ' The server writes one line once it listens, then one per call, which are read and dropped.
-        Dim ready = _server.StandardOutput.ReadLine()
-        Threading.Tasks.Task.Run(Sub() _server.StandardOutput.ReadToEnd())
-        File.Delete(dataFile)
-        If ready Is Nothing OrElse Not ready.StartsWith("Listening") Then
-            Dispose()
-            Throw New InvalidOperationException("The server stand-in did not start: " & ready)
-        End If
-        GartaZosConfiguration.SetWebServerUrl("http://127.0.0.1:" & port & "/")
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        If Not _server.HasExited Then _server.Kill()
-        _server.Dispose()
-    End Sub
+        _dataFile = Path.Combine(Path.GetTempPath(), "centralpoint-" & Guid.NewGuid().ToString("N") & ".json")
+        File.WriteAllText(_dataFile, data.ToString())
+        Return _dataFile
+    End Function
 End Class
 
 Public Class DataAccessTests
-    Implements IClassFixture(Of CentralPointServerFixture)
+    Implements IClassFixture(Of BudgetServerFixture)
 
     Private Const Officer = "U1"
     Private Const Jdoe = "U2"
 
-    Public Sub New(server As CentralPointServerFixture)
+    Public Sub New(server As BudgetServerFixture)
         ' Every DAL keeps what it loaded for all instances; each test starts from the server.
         Call New ProcessDAL(Nothing).Reset()
         Call New EnvironmentBL(Nothing).ClearCache()

@@ -17,23 +17,11 @@ Public Class CentralPointServerFixture
     Private ReadOnly _server As Process
 
     Public Sub New()
-        Dim listener As New TcpListener(IPAddress.Loopback, 0)
-        listener.Start()
-        Dim port = CType(listener.LocalEndpoint, IPEndPoint).Port
-        listener.Stop()
+        Me.New(Nothing)
+    End Sub
 
-        Dim exe = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "CentralPointServer.exe")
-        Dim isWindows = Environment.OSVersion.Platform = PlatformID.Win32NT
-        _server = Process.Start(New ProcessStartInfo(If(isWindows, exe, "mono"), If(isWindows, "", """" & exe & """ ") & port) With {
-            .UseShellExecute = False, .RedirectStandardOutput = True, .CreateNoWindow = True})
-        ' The server writes one line once it listens, then one per call, which are read and dropped.
-        Dim ready = _server.StandardOutput.ReadLine()
-        Threading.Tasks.Task.Run(Sub() _server.StandardOutput.ReadToEnd())
-        If ready Is Nothing OrElse Not ready.StartsWith("Listening") Then
-            Dispose()
-            Throw New InvalidOperationException("The server stand-in did not start: " & ready)
-        End If
-        GartaZosConfiguration.SetWebServerUrl("http://127.0.0.1:" & port & "/")
+    Protected Sub New(dataFile As String)
+        GartaZosConfiguration.SetWebServerUrl(StartServer(_server, dataFile))
 
         Dim services As New Dratalia.Services.ServiceManager()
         services.Add(Of ILoggerFactory)(NullLoggerFactory.Instance)
@@ -49,6 +37,38 @@ Public Class CentralPointServerFixture
         If Not response.Result Then Throw New InvalidOperationException("The server refused " & userName)
         GartaZosConfiguration.LoginToken = response.AccessKey
         Return response.AccessKey
+    End Function
+
+    ''' <summary>
+    ''' Starts the server stand-in from the test's output folder on a free local port, with its own
+    ''' data or the given data file, and returns its address. It writes one line once it listens,
+    ''' then one per call, which go to onLine (or are dropped).
+    ''' </summary>
+    Public Shared Function StartServer(ByRef server As Process, Optional dataFile As String = Nothing, Optional onLine As Action(Of String) = Nothing) As String
+        Dim listener As New TcpListener(IPAddress.Loopback, 0)
+        listener.Start()
+        Dim port = CType(listener.LocalEndpoint, IPEndPoint).Port
+        listener.Stop()
+
+        Dim exe = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "CentralPointServer.exe")
+        Dim isWindows = Environment.OSVersion.Platform = PlatformID.Win32NT
+        Dim arguments = port & If(dataFile Is Nothing, "", " """ & dataFile & """")
+        Dim started = Process.Start(New ProcessStartInfo(If(isWindows, exe, "mono"), If(isWindows, "", """" & exe & """ ") & arguments) With {
+            .UseShellExecute = False, .RedirectStandardOutput = True, .CreateNoWindow = True})
+        server = started
+        Dim ready = started.StandardOutput.ReadLine()
+        Threading.Tasks.Task.Run(Sub()
+                                     Dim line = started.StandardOutput.ReadLine()
+                                     While line IsNot Nothing
+                                         onLine?.Invoke(line)
+                                         line = started.StandardOutput.ReadLine()
+                                     End While
+                                 End Sub)
+        If ready Is Nothing OrElse Not ready.StartsWith("Listening") Then
+            If Not started.HasExited Then started.Kill()
+            Throw New InvalidOperationException("The server stand-in did not start: " & ready)
+        End If
+        Return "http://127.0.0.1:" & port & "/"
     End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose

@@ -1,7 +1,5 @@
 Imports System.Collections.Concurrent
 Imports System.IO
-Imports System.Net
-Imports System.Net.Sockets
 Imports System.Windows.Forms
 Imports BICoreModels.ServiceModels
 Imports Excel.GartaZo
@@ -23,29 +21,7 @@ Public Class AddInFixture
     Public ReadOnly ServerLog As New ConcurrentQueue(Of String)
 
     Public Sub New()
-        Dim folder = AppDomain.CurrentDomain.BaseDirectory
-        Dim listener As New TcpListener(IPAddress.Loopback, 0)
-        listener.Start()
-        Dim port = CType(listener.LocalEndpoint, IPEndPoint).Port
-        listener.Stop()
-
-        Dim exe = Path.Combine(folder, "CentralPointServer.exe")
-        Dim isWindows = Environment.OSVersion.Platform = PlatformID.Win32NT
-        _server = Process.Start(New ProcessStartInfo(If(isWindows, exe, "mono"), If(isWindows, "", """" & exe & """ ") & port) With {
-            .UseShellExecute = False, .RedirectStandardOutput = True, .CreateNoWindow = True})
-        Dim ready = _server.StandardOutput.ReadLine()
-        Threading.Tasks.Task.Run(Sub()
-                                     Dim line = _server.StandardOutput.ReadLine()
-                                     While line IsNot Nothing
-                                         ServerLog.Enqueue(line)
-                                         line = _server.StandardOutput.ReadLine()
-                                     End While
-                                 End Sub)
-        If ready Is Nothing OrElse Not ready.StartsWith("Listening") Then
-            Dispose()
-            Throw New InvalidOperationException("The server stand-in did not start: " & ready)
-        End If
-        WebServerUrl = "http://127.0.0.1:" & port & "/"
+        WebServerUrl = CentralPointServerFixture.StartServer(_server, onLine:=AddressOf ServerLog.Enqueue)
 
         ' The add-in takes its language from the user's settings, which other programs may have left.
         Call New Dratalia.Services.ServiceManager().GetService(Of Dratalia.Interfaces.IUserSettingsManager)().StoreSetting(BICoreModels.UserSettingTypes.Language, "en")
