@@ -7,6 +7,7 @@ using System.Linq;
 using BICoreModels.BusinessEntities;
 using BICoreModels.ServiceModels;
 using BICoreModels.ViewModels;
+using Excel.GartaZo;
 using Newtonsoft.Json;
 using Newtonsoft.Json.Serialization;
 
@@ -57,24 +58,6 @@ namespace CentralPointServer
                     ? type.Assembly.GetType("BICoreModels.BusinessEntities." + type.Name.Substring(1) + "Entity") : null;
                 return base.ResolveContract(entity ?? type);
             }
-        }
-
-        /// <summary>Type names bind only to the model assemblies and to generic collections of their types.</summary>
-        private sealed class ModelTypesBinder : DefaultSerializationBinder
-        {
-            private static readonly HashSet<string> Assemblies = new HashSet<string> { "BICoreModels", "ORMModels", "Shared.Objects", "Dratalia.DBProviders.Abstractions", "Dratalia.Globals" };
-
-            public override Type BindToType(string assemblyName, string typeName)
-            {
-                var type = base.BindToType(assemblyName, typeName);
-                if (!Allowed(type))
-                    throw new JsonSerializationException("Type '" + typeName + "' is not a model type.");
-                return type;
-            }
-
-            private static bool Allowed(Type type) => type.IsArray ? Allowed(type.GetElementType())
-                : type.IsGenericType && !Assemblies.Contains(type.Assembly.GetName().Name) ? type.Namespace == "System.Collections.Generic" && type.GetGenericArguments().All(Allowed)
-                : Assemblies.Contains(type.Assembly.GetName().Name) || type.IsPrimitive || type == typeof(string) || type == typeof(object);
         }
     }
 
