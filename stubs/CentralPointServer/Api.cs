@@ -378,9 +378,14 @@ namespace CentralPointServer
             List<BISqlColumnMetaData> metaData;
             try
             {
-                cursor.Rows = Query.Run(process, _store.Rows.TryGetValue(process.ProcessId, out var rows) ? rows : new List<Dictionary<string, string>>(), model, out metaData);
+                // The server's SQL has the process filter and the user's restriction as its where clause,
+                // its variables from the query's environment or else the user's default one.
+                var where = string.Join(" and ", new[] { process.ProcessWhere, Restriction(Me, process.ProcessId) }.Where(c => !string.IsNullOrWhiteSpace(c)).Select(c => "(" + c + ")"));
+                var environmentId = string.IsNullOrEmpty(model.EnvId) ? Environments().FirstOrDefault(e => e.IsDefault)?.ID : model.EnvId;
+                cursor.Rows = Query.Run(process, _store.Rows.TryGetValue(process.ProcessId, out var rows) ? rows : new List<Dictionary<string, string>>(),
+                    Resolve(environmentId ?? string.Empty, where), Me.DisplayLevel, model, out metaData);
             }
-            catch (InvalidOperationException ex)
+            catch (Exception ex) when (ex is InvalidOperationException || ex is System.Data.DataException)
             {
                 return new ExcelQueryInitializeResponse { ErrorMessage = ex.Message };
             }

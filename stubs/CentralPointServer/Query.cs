@@ -1,7 +1,8 @@
 // Part of the central point server stand-in (see Program.cs): runs a QueryAggregateModel over the
-// rows of a process as the server's SQL would: filter, group by with aggregations, distinct, order
-// by, top. NULL takes part in no comparison. Columns come out as the group-by fields that are not
-// selected, then the fields in order.
+// rows of a process as the server's SQL would: the process's where clause (its filter and the
+// user's restriction), filter, group by with aggregations, distinct, order by, top. NULL takes part
+// in no comparison. Columns come out as the group-by fields that are not selected, then the fields
+// in order; a field above the user's display level is not served.
 using System;
 using System.Collections.Generic;
 using System.Data;
@@ -19,16 +20,17 @@ namespace CentralPointServer
 {
     internal static class Query
     {
-        public static List<List<string>> Run(ProcessEntity process, List<Dictionary<string, string>> data, QueryAggregateModel model, out List<BISqlColumnMetaData> metaData)
+        public static List<List<string>> Run(ProcessEntity process, List<Dictionary<string, string>> data, string where, int displayLevel, QueryAggregateModel model, out List<BISqlColumnMetaData> metaData)
         {
-            IProcessField Field(string key) => process.Fields.FirstOrDefault(f => string.Equals(f.FieldKeyInScript, key, StringComparison.OrdinalIgnoreCase))
+            bool Hidden(string key) => process.Fields.Any(f => Same(f.FieldKeyInScript, key) && f.VisibleLevel > displayLevel);
+            IProcessField Field(string key) => process.Fields.FirstOrDefault(f => string.Equals(f.FieldKeyInScript, key, StringComparison.OrdinalIgnoreCase) && f.VisibleLevel <= displayLevel)
                 ?? throw new InvalidOperationException($"Field '{key}' is not in process {process.ProcessId}.");
             string Value(Dictionary<string, string> row, string key) => row.TryGetValue(Field(key).FieldKey, out var v) ? v : null;
 
-            var rows = data.Where(row => model.RootFilterGroup == null || Matches(model.RootFilterGroup, key => Value(row, key))).ToList();
+            var rows = Where(process, data, where).Where(row => model.RootFilterGroup == null || Matches(model.RootFilterGroup, key => Value(row, key))).ToList();
 
             var columns = model.GroupBy.Where(g => !model.Fields.Any(f => f.Aggregation == null && Same(f.FieldKeyInScript, g)))
-                .Select(g => new QueryFieldModel(g, null)).Concat(model.Fields).ToList();
+                .Select(g => new QueryFieldModel(g, null)).Concat(model.Fields.Where(f => !Hidden(f.FieldKeyInScript))).ToList();
             List<(List<string> Values, List<Dictionary<string, string>> Source)> result;
             if (model.GroupBy.Count > 0 || model.Fields.Any(f => f.Aggregation != null))
             {
@@ -64,6 +66,23 @@ namespace CentralPointServer
 
             metaData = columns.Select((c, i) => MetaData(Field(c.FieldKeyInScript), c.Aggregation, i)).ToList();
             return output.ToList();
+        }
+
+        /// <summary>
+        /// The rows that an SQL where clause over the process's fields ([S].[Year] or "S"."Year")
+        /// lets through, evaluated as a DataTable expression with numbers as numbers.
+        /// </summary>
+        private static IEnumerable<Dictionary<string, string>> Where(ProcessEntity process, List<Dictionary<string, string>> rows, string where)
+        {
+            if (string.IsNullOrWhiteSpace(where))
+                return rows;
+            var table = new DataTable { Locale = CultureInfo.InvariantCulture };
+            foreach (var field in process.Fields)
+                table.Columns.Add(field.FieldKey, field.DataType == DrataliaDataTypes.NUMERIC || field.DataType == DrataliaDataTypes.INTEGER ? typeof(decimal) : typeof(string));
+            foreach (var row in rows)
+                table.Rows.Add(process.Fields.Select(f => row.TryGetValue(f.FieldKey, out var v) && v != null ? v : (object)DBNull.Value).ToArray());
+            var passed = new HashSet<DataRow>(table.Select(Regex.Replace(where, @"[\[""](\w+)[\]""]\.[\[""](\w+)[\]""]", "[$1.$2]")));
+            return rows.Where((row, i) => passed.Contains(table.Rows[i]));
         }
 
         private static bool Matches(QueryFilterModel filter, Func<string, string> value)
