@@ -260,8 +260,9 @@ namespace CentralPointServer
             ? new GetProcessOrderByResponse(p.ProcessOrderBy, Ok()) : new GetProcessOrderByResponse(null, NotAvailable(r.ProcessId));
 
         /// <summary>
-        /// The process statement for the environment's data source, with its where clause made of
-        /// the process filter, the user's restriction and the query; library and variables resolved.
+        /// The process statement for the environment's data source, with the query as its where
+        /// clause (the add-in puts the process filter and the user's restriction in it); library and
+        /// variables resolved.
         /// </summary>
         public GetProcessSqlStringResolvedResponse GetProcessSqlStringResolved(GetProcessSqlStringResolvedRequest r)
         {
@@ -271,7 +272,7 @@ namespace CentralPointServer
             if (process == null || dataSource == null)
                 return new GetProcessSqlStringResolvedResponse(null, process == null ? NotAvailable(r.ProcessId) : NotAuthorized(r.EnvironmentId));
 
-            var conditions = new[] { process.ProcessWhere, Restriction(Me, process.ProcessId), r.Query }.Where(c => !string.IsNullOrWhiteSpace(c)).Select(c => "(" + c + ")").ToList();
+            var conditions = new[] { r.Query }.Where(c => !string.IsNullOrWhiteSpace(c)).Select(c => "(" + c + ")").ToList();
             var sql = process.GetSqlStatement(dataSource.DataSourceType, dataSource.FieldDelimiter)
                 .Replace(" where 1=2", conditions.Count > 0 ? " where " + string.Join(" and ", conditions) : string.Empty)
                 .Replace("@LIB_", string.IsNullOrEmpty(dataSource.DatabaseSchemaName) ? string.Empty : dataSource.DatabaseSchemaName + ".");

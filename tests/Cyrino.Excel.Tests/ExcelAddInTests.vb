@@ -413,7 +413,8 @@ Public Class ExcelAddInTests
     Public Sub SqlWhereOfAProcess()
         Assert.Equal("select ""B"".""Account"",""B"".""Planned"" from FIN.""BUDGET"" ""B"" where ((""B"".""Account"" = '6000'))",
                      _addIn.GetProcessSQLWhere("ENV2", "102", "", "B.Account", "6000"))
-        Assert.EndsWith("where ([S].[Year] <= 2024) and ([S].[Year] <= 2024 AND ([R].[Name] = 'East'))", _addIn.GetProcessSQLWhere("ENV1", "101", "1", "R.Name", "East"))
+        Assert.EndsWith("where ([S].[Year] <= 2024 AND ([R].[Name] = 'East'))", _addIn.GetProcessSQLWhere("ENV1", "101", "1", "R.Name", "East"))
+        Assert.EndsWith("where (([R].[Name] = 'East'))", _addIn.GetProcessSQLWhere("ENV1", "101", "1", "R.Name", "East", False))
     End Sub
 
     <Fact>

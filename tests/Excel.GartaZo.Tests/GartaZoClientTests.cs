@@ -77,7 +77,7 @@ namespace Excel.GartaZo.Tests
                 _process.GetProcessFrom("101", DataSourceType.SQLSERVER, FieldDelimiter.Brackets).GetProcessFromResult);
             var sql = _process.GetProcessSqlStringResolved(new GetProcessSqlStringResolvedRequest(GartaZosConfiguration.LoginToken, "101", "ENV1", "[R].[Name] = 'East'")).GetProcessSqlStringResolvedResult;
             Assert.StartsWith("select [R].[Name],[S].[Year],[S].[Product],[S].[Amount],[S].[Quantity] from dbo.[SALES] [S] left join dbo.[REGION] [R] on [S].[RegionCode]=[R].[Code]", sql);
-            Assert.EndsWith(" where ([S].[Year] <= 2024) and ([S].[Amount] >= 0) and ([R].[Name] = 'East')", sql);
+            Assert.EndsWith(" where ([R].[Name] = 'East')", sql);
             Assert.Equal("2024", _process.GetVariableValue("ENV1", "@@CURRENT_YEAR").VariableValue);
         }
 
