@@ -156,6 +156,10 @@ namespace CentralPointServer
             return new ResetAndSendPasswordResponse(true, false, Ok());
         }
 
+        /// <summary>The installer's settings check: the server answers.</summary>
+        [Anonymous]
+        public string HealthCheck() => "Healthy";
+
         // ---- Central point ----------------------------------------------------------------
 
         public CanIUseTheProductResponse CanIUseTheProduct(CanIUseTheProductRequest r) =>

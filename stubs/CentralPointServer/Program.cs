@@ -5,7 +5,7 @@
 // login and checks it on every call (Authorization: Bearer), filters lists by the user's rights, runs
 // each QueryAggregateModel over the rows and hands the result out in batches. Its licence answers
 // always refuse. State (sessions, changed passwords, cursors) lives as long as the process.
-// Its SignalR side answers under /signalr/ (SignalR.cs).
+// GET /api/HealthCheck answers the installer's check. Its SignalR side answers under /signalr/ (SignalR.cs).
 // Start: mono CentralPointServer.exe <port> [data.json]   (listens on 127.0.0.1 only)
 using System;
 using System.IO;
@@ -48,7 +48,8 @@ namespace CentralPointServer
             {
                 var segments = context.Request.Url.AbsolutePath.Trim('/').Split('/');
                 var method = segments.Length == 3 && segments[0] == "api" && context.Request.HttpMethod == "POST"
-                    ? typeof(Api).GetMethod(segments[2], BindingFlags.Public | BindingFlags.Instance | BindingFlags.DeclaredOnly) : null;
+                    ? typeof(Api).GetMethod(segments[2], BindingFlags.Public | BindingFlags.Instance | BindingFlags.DeclaredOnly)
+                    : context.Request.Url.AbsolutePath == "/api/HealthCheck" && context.Request.HttpMethod == "GET" ? typeof(Api).GetMethod(nameof(Api.HealthCheck)) : null;
                 if (method == null)
                     throw new EntryPointNotFoundException("No route " + context.Request.Url.AbsolutePath);
 
