@@ -30,6 +30,8 @@ namespace CentralPointServer
         private readonly Dictionary<string, Cursor> _cursors = new Dictionary<string, Cursor>();
         private readonly Dictionary<string, IProfile> _credentials = new Dictionary<string, IProfile>();
         private readonly Dictionary<string, string> _parameters = new Dictionary<string, string>();
+        /// <summary>"service id|user name" of each user a single sign-on service named and the server mapped, until that user's login.</summary>
+        private readonly HashSet<string> _signedOn = new HashSet<string>();
         private Session _session;
         private string _remoteAddress;
 
@@ -55,10 +57,11 @@ namespace CentralPointServer
         {
             var response = new ConnectForExcelWithRememberMeResponse { LicenseStatus = Licence, LoginStatus = LoginErrorType.IncorrectPassword };
             var user = IsPath(r.CpPath) ? UserByName(r.User) : null;
-            if (user == null || user.Password != r.Password)
+            // Without a password only a user just mapped through the single sign-on service named as domain gets in, once.
+            if (user == null || (string.IsNullOrEmpty(r.Password) ? !_signedOn.Remove(r.Domain + "|" + user.User.UserName) : user.Password != r.Password))
                 return response;
 
-            // The password passed: the session opens, and the licence still refuses.
+            // The password (or the single sign-on) passed: the session opens, and the licence still refuses.
             response.Result = true;
             response.LoginStatus = LoginErrorType.LicenseError;
             response.AccessKey = Open(user);
@@ -473,8 +476,10 @@ namespace CentralPointServer
         {
             var user = AuthService(r.CpPath, r.ServiceId) == null ? null
                 : _store.Users.FirstOrDefault(u => u.ExternalIds.TryGetValue(r.ServiceId, out var id) && string.Equals(id, r.ExternalUserIdentifier, StringComparison.OrdinalIgnoreCase));
-            return user == null ? new GetAuthServiceUserNameAnonymouslyResponse(false, null, Error($"No user is known as {r.ExternalUserIdentifier} at {r.ServiceId}."))
-                : new GetAuthServiceUserNameAnonymouslyResponse(true, user.User.UserName, Ok());
+            if (user == null)
+                return new GetAuthServiceUserNameAnonymouslyResponse(false, null, Error($"No user is known as {r.ExternalUserIdentifier} at {r.ServiceId}."));
+            _signedOn.Add(r.ServiceId + "|" + user.User.UserName);
+            return new GetAuthServiceUserNameAnonymouslyResponse(true, user.User.UserName, Ok());
         }
 
         // ---- Environment, reporting tree, view --------------------------------------------------
