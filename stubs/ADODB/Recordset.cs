@@ -34,7 +34,8 @@ namespace ADODB
         public CursorLocationEnum CursorLocation { get; set; } = CursorLocationEnum.adUseServer;
         public Fields Fields { get; }
         public int RecordCount => Rows.Count;
-        public bool EOF => Position >= Rows.Count;
+        public bool EOF => Rows.Count == 0 || Position >= Rows.Count;
+        public bool BOF => Rows.Count == 0 || Position < 0;
 
         public void Open(object Source = null, object ActiveConnection = null, CursorTypeEnum CursorType = CursorTypeEnum.adOpenUnspecified, LockTypeEnum LockType = LockTypeEnum.adLockUnspecified, int Options = -1)
         {
