@@ -16,6 +16,14 @@ namespace Wix.ExcelAddIn.UI
         {
             DataContext = viewModel;
             InitializeComponent();
+            // The licence is read when the page is shown; the command runs only while no document is loaded.
+            Loaded += (sender, e) =>
+            {
+                if (viewModel.LoadLicense.CanExecute(null))
+                {
+                    viewModel.LoadLicense.Execute(null);
+                }
+            };
         }
     }
 }

@@ -16,5 +16,6 @@ public partial class ProgressPageView
         // Set before InitializeComponent so bindings resolve against the view model.
         DataContext = viewModel ?? throw new ArgumentNullException(nameof(viewModel));
         InitializeComponent();
+        progressImage.Source = imageLoader.LoadImage(ResourcesConstants.PROGRESS_PAGE_IMAGE_PATH);
     }
 }

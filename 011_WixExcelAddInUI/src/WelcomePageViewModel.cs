@@ -71,8 +71,11 @@ namespace Wix.ExcelAddIn.UI
             if (ContextHelper.LaunchAction == LaunchAction.Uninstall)
             {
                 var wixBundleName = _wixBuiltInVariablesRepository.WixBundleName;
-                var confirmationMessage = string.Format(Localisation.Confirmation_Uninstalling, wixBundleName);
-                if (InteractionService.ShowConfirmDialog(confirmationMessage, Localisation.Confirmation_UninstallingHeaderText) == MessageBoxResult.Yes)
+                // The texts count the first task {0} out of the bundle's packages {1} and name the bundle {2}.
+                var packageCount = PackageConfiguration.PackageList.Count;
+                var confirmationMessage = string.Format(Localisation.Confirmation_Uninstalling, 1, packageCount, wixBundleName);
+                var confirmationTitle = string.Format(Localisation.Confirmation_UninstallingHeaderText, 1, packageCount, wixBundleName);
+                if (InteractionService.ShowConfirmDialog(confirmationMessage, confirmationTitle) == MessageBoxResult.Yes)
                 {
                     return true;
                 }
