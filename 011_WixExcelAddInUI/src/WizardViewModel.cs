@@ -55,6 +55,7 @@ namespace Wix.ExcelAddIn.UI
         }
 
         public BitmapImage ProductLogo { get; }
+        public ProgressEntry Progress { get; } = new ProgressEntry();
         public PageType NextPageType => _navigationHelper.GetNextPageOrDefault(CurrentPageType);
 
         public PageType CurrentPageType

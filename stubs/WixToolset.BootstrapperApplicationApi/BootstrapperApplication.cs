@@ -26,6 +26,7 @@ namespace WixToolset.BootstrapperApplicationApi
         public event EventHandler<ApplyBeginEventArgs> ApplyBegin;
         public event EventHandler<ApplyCompleteEventArgs> ApplyComplete;
         public event EventHandler<ExecutePackageBeginEventArgs> ExecutePackageBegin;
+        public event EventHandler<ProgressEventArgs> Progress;
         public event EventHandler<ErrorEventArgs> Error;
         public event EventHandler<ShutdownEventArgs> Shutdown;
 
@@ -50,6 +51,7 @@ namespace WixToolset.BootstrapperApplicationApi
         protected internal virtual void OnApplyBegin(ApplyBeginEventArgs args) => ApplyBegin?.Invoke(this, args);
         protected internal virtual void OnApplyComplete(ApplyCompleteEventArgs args) => ApplyComplete?.Invoke(this, args);
         protected internal virtual void OnExecutePackageBegin(ExecutePackageBeginEventArgs args) => ExecutePackageBegin?.Invoke(this, args);
+        protected internal virtual void OnProgress(ProgressEventArgs args) => Progress?.Invoke(this, args);
         protected internal virtual void OnError(ErrorEventArgs args) => Error?.Invoke(this, args);
         protected internal virtual void OnShutdown(ShutdownEventArgs args) => Shutdown?.Invoke(this, args);
     }

@@ -324,7 +324,7 @@ namespace WixToolset.BootstrapperApplicationApi
         }
 
         /// <summary>
-        /// Executes the plan: each package planned Present or Absent takes that state, unless it fails,
+        /// Executes the plan: each package planned Present or Absent takes that state (raising Progress), unless it fails,
         /// which raises Error and stops with HRESULT_FROM_WIN32 of the error (of 1602, user exit, when
         /// the application answers Cancel). On success related bundles planned Absent are removed.
         /// </summary>
@@ -335,7 +335,8 @@ namespace WixToolset.BootstrapperApplicationApi
 
             int status = 0;
             var restart = ApplyRestart.None;
-            foreach (var planned in _plannedPackages.Where(p => p.Value is RequestState.Present or RequestState.Absent))
+            var executed = _plannedPackages.Where(p => p.Value is RequestState.Present or RequestState.Absent).ToList();
+            foreach (var planned in executed)
             {
                 var package = planned.Key;
                 ba.OnExecutePackageBegin(new ExecutePackageBeginEventArgs(package.Id, planned.Value));
@@ -350,6 +351,7 @@ namespace WixToolset.BootstrapperApplicationApi
                 }
 
                 package.State = planned.Value == RequestState.Present ? PackageState.Present : PackageState.Absent;
+                ba.OnProgress(new ProgressEventArgs(package.Id, 100, (executed.IndexOf(planned) + 1) * 100 / executed.Count));
                 if (package.RestartRequired)
                 {
                     restart = ApplyRestart.RestartRequired;

@@ -124,6 +124,15 @@ namespace WixToolset.BootstrapperApplicationApi
         public RequestState Action { get; }
     }
 
+    public class ProgressEventArgs : HResultEventArgs
+    {
+        public ProgressEventArgs(string packageId, int progressPercentage, int overallPercentage)
+        { PackageId = packageId; ProgressPercentage = progressPercentage; OverallPercentage = overallPercentage; }
+        public string PackageId { get; }
+        public int ProgressPercentage { get; }
+        public int OverallPercentage { get; }
+    }
+
     public class ErrorEventArgs : HResultEventArgs
     {
         public ErrorEventArgs(ErrorType errorType, string packageId, int errorCode, string errorMessage, int uiHint)
