@@ -59,11 +59,15 @@ Public Module fLoadingScreenFactory
                 frmTemp.closeForm = True
                 Try
                     ' Close must run on the thread that owns the form; Invoke throws
-                    ' InvalidOperationException if the handle does not exist.
-                    frmTemp.Invoke(
-                        Sub()
-                            frmTemp.Close()
-                        End Sub)
+                    ' InvalidOperationException if the handle does not exist. A cancelled screen
+                    ' closes itself (Stop is its Cancel button), and its thread may be gone by now,
+                    ' with nothing left to answer the Invoke.
+                    If Not cancelled Then
+                        frmTemp.Invoke(
+                            Sub()
+                                frmTemp.Close()
+                            End Sub)
+                    End If
                 Catch ex As InvalidOperationException
                 End Try
                 If Not frmTemp.IsDisposed Then
