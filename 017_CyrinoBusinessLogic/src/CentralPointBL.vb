@@ -64,8 +64,16 @@ Public Class CentralPointBL
         End If
     End Sub
 
+    ''' <summary>
+    ''' False when the server refuses the session: the client raises a refusal, a refused token
+    ''' among them, as ApiException.
+    ''' </summary>
     Public Function AscertainConnectionForExcel(ByRef centralPoint As CentralPointEntityForExcelAddIn, ByRef user As UserEntity, ByRef isAdmin As Boolean, ByRef culture As String) As Boolean
-        Return _dal.AscertainConnectionForExcel(centralPoint, user, isAdmin, culture)
+        Try
+            Return _dal.AscertainConnectionForExcel(centralPoint, user, isAdmin, culture)
+        Catch ex As Global.Excel.GartaZo.ApiException
+            Return False
+        End Try
     End Function
 
     Public Function GetDrataliaVersionInfo() As DrataliaVersionInfoResponse

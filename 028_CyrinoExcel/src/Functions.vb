@@ -434,6 +434,9 @@ Partial Public Class Functions
             If _proxy.InitializeLogin(token, user.ID, error99) Then
                 _connectionFailed = False
                 _initialized = True
+                ' A token refused before this one raised RequireInit; this session is new, so the
+                ' next Init keeps it.
+                GartaZosConfiguration.RequireInit = False
                 SetLoginContext(token, centralPoint, username, Nothing, user.ID, _productID, Nothing)
                 Thread.CurrentThread.CurrentCulture = CultureSettings.CaltetixDefaultCulture
                 ' As in Init: UserID must be set before the environment and catalog lists are filled.

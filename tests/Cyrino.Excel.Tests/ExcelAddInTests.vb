@@ -173,6 +173,13 @@ Public Class ExcelAddInTests
     End Sub
 
     <Fact>
+    Public Sub ARefusedTokenGivesFalseAndAGoodOneAfterItASession()
+        Assert.False(_addIn.AuthenticateWithToken("officer", "no-such-token", "12345", "DEMO", _host.WebServerUrl))
+        Assert.True(_host.SignIn())
+        Assert.Equal("230", _addIn.DrataliaQuery("101", "ENV1", "", "S.Amount", "SUM", "R.Name", 0, False, "East", ".", False))
+    End Sub
+
+    <Fact>
     Public Sub LogoutEndsTheSessionAtTheServer()
         _addIn.Logout()
         Dim errorMessage As String = Nothing
