@@ -231,15 +231,15 @@ Partial Public Class Functions
     End Function
 
     ''' <summary>
-    ''' Removes every key that occurs, ignoring case, inside both the catalog process ID and the
-    ''' environment key, because InStr looks for its second argument within its first. It always
+    ''' Removes every key that holds, ignoring case, both the catalog process ID and the
+    ''' environment key (InStr looks for its second argument within its first). It always
     ''' returns True, so callers cannot tell whether anything was removed.
     ''' </summary>
     Private Function ResetLocalCache(catalogProcessID As String, environmentKey As String) As Boolean
         ' Keys returns a snapshot of the dictionary, so calling TryRemove inside the loop does
         ' not invalidate the enumeration.
         For Each key In _cacheLocal.Keys
-            If InStr(catalogProcessID, key, CompareMethod.Text) <> 0 AndAlso InStr(environmentKey, key, CompareMethod.Text) <> 0 Then
+            If InStr(key, catalogProcessID, CompareMethod.Text) <> 0 AndAlso InStr(key, environmentKey, CompareMethod.Text) <> 0 Then
                 _cacheLocal.TryRemove(key, Nothing)
             End If
         Next

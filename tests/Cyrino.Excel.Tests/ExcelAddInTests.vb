@@ -370,6 +370,25 @@ Public Class ExcelAddInTests
     End Sub
 
     <Fact>
+    Public Sub AfterCacheResetAForcedValueIsReadFromTheServerAgain()
+        Dim queries = Function() _host.ServerLog.Where(Function(line) line.Contains("/ExcelQueryInitialize ")).Count()
+        Dim asked = queries()
+        Assert.Equal("70", _addIn.DrataliaQuery("101", "ENV1", "", "S.Amount", "SUM", "R.Name", 0, False, "North", ".", True))
+        Assert.True(Threading.SpinWait.SpinUntil(Function() queries() = asked + 1, 5000))
+
+        Answer("ManualCacheReset",
+            Sub(f)
+                Find(Of ComboBox)(f, "cboReference").SelectedIndex = 0
+                Click(f, "btnOK")
+            End Sub)
+        Answer("fMessageBox", Sub(f) Find(Of Panel)(f, "pnlButtons").Controls.Cast(Of Button)().First(Function(b) b.Text = "OK").PerformClick())
+        _addIn.DrataliaCacheReset(Refs)
+        ThrowDialogFailure()
+        Assert.Equal("70", _addIn.DrataliaQuery("101", "ENV1", "", "S.Amount", "SUM", "R.Name", 0, False, "North", ".", False))
+        Assert.True(Threading.SpinWait.SpinUntil(Function() queries() = asked + 2, 5000))
+    End Sub
+
+    <Fact>
     Public Sub PreferencesAndResourceTextsAndIcons()
         Answer("Preferences",
             Sub(f)
