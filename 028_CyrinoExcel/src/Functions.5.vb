@@ -363,13 +363,14 @@ Partial Public Class Functions
             Return (String.Empty, String.Empty)
         End If
 
-        ' Values starting with "[" or "<" yield no link, so the cell keeps its original text.
+        ' Values starting with "[" or "<" are read as a markdown link [text](url) or an HTML
+        ' anchor; one that is neither yields no link, so the cell keeps its original text.
         If input(0) = "[" Then
-            Return Nothing
+            Return GetHyperlinkFromMarkdown(input)
         End If
 
         If input(0) = "<" Then
-            Return Nothing
+            Return GetHyperlinkFromHTML(input)
         End If
 
         ' Any other value is taken whole as the URL, shown with the details text.

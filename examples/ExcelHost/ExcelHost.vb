@@ -1,6 +1,7 @@
 ' Does Excel's part for the add-in and no more: loads the add-in beside this program, creates
 ' Cyrino.Excel.Functions as Excel's VBA front end does (CreateObject), and runs one call per input
-' line, "Method arg1 arg2 ..." (double quotes keep spaces in an argument; # starts a comment).
+' line, "Method arg1 arg2 ..." (double quotes keep spaces in an argument, and "" in them is one
+' double quote, as in VBA; # starts a comment).
 ' Each result is printed; a recordset is printed row by row, as CopyFromRecordset would fill cells.
 Module ExcelHost
 
@@ -50,9 +51,10 @@ Module ExcelHost
     Private Function SplitLine(line As String) As List(Of String)
         Dim words As New List(Of String)
         Dim word As New Text.StringBuilder()
-        Dim quoted As Boolean = False, inWord As Boolean = False
+        Dim quoted As Boolean = False, inWord As Boolean = False, previous As Char = " "c
         For Each c As Char In line
             If c = """"c Then
+                If Not quoted AndAlso previous = """"c Then word.Append(c)
                 quoted = Not quoted
                 inWord = True
             ElseIf Char.IsWhiteSpace(c) AndAlso Not quoted Then
@@ -65,6 +67,7 @@ Module ExcelHost
                 word.Append(c)
                 inWord = True
             End If
+            previous = c
         Next
         If inWord Then words.Add(word.ToString())
         Return words

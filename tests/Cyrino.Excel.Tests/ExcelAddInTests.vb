@@ -436,6 +436,12 @@ Public Class ExcelAddInTests
     End Sub
 
     <Fact>
+    Public Sub MarkdownAndHtmlLinksGiveTheirTextAndAddress()
+        Assert.Equal(("Invoice 2", "http://docs.example/2"), _addIn.ExtractHyperlinkInfo("[Invoice 2](http://docs.example/2)"))
+        Assert.Equal(("Order 3", "http://docs.example/3"), _addIn.ExtractHyperlinkInfo("<a href=""http://docs.example/3"">Order 3</a>"))
+    End Sub
+
+    <Fact>
     Public Sub SqlWhereOfAProcess()
         Assert.Equal("select ""B"".""Account"",""B"".""Planned"" from FIN.""BUDGET"" ""B"" where ((""B"".""Account"" = '6000'))",
                      _addIn.GetProcessSQLWhere("ENV2", "102", "", "B.Account", "6000"))
