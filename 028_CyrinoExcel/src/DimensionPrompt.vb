@@ -66,15 +66,16 @@ Public Class DimensionPrompt
     End Sub
 
     ''' <summary>
-    ''' Lists the dimensions of the chosen reference's process in its environment.
+    ''' Lists the dimensions of the chosen reference's process in its environment that have a
+    ''' prompt, the ones DrataliaPrompt can offer; an unknown process lists none.
     ''' </summary>
     Private Sub cboReference_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cboReference.SelectedIndexChanged
         lstDimensions.Items.Clear()
         If cboReference.SelectedIndex > -1 Then
             Dim reference As XmlNode = _references(cboReference.SelectedIndex)
             Me.Cursor = Cursors.WaitCursor
-            For Each column As ColumnInfo In _functions.GetDimensionsList(reference.Attributes.GetNamedItem("cat").Value, reference.Attributes.GetNamedItem("env").Value)
-                lstDimensions.Items.Add(column)
+            For Each column As ColumnInfo In If(_functions.GetDimensionsList(reference.Attributes.GetNamedItem("cat").Value, reference.Attributes.GetNamedItem("env").Value), New ColumnInfo() {})
+                If column.IsPromptable Then lstDimensions.Items.Add(column)
             Next
             Me.Cursor = Cursors.Default
         End If
