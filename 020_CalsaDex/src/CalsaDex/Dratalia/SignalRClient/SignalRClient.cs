@@ -163,12 +163,14 @@ namespace CalsaDex.Dratalia.SignalRClient
                 if (delay.HasValue)
                 {
                     // One-shot timer; clearing the field before starting lets the close from a
-                    // failed start schedule the next attempt.
+                    // failed start schedule the next attempt. It is stored before it is started,
+                    // so even a 0 ms delay clears the field only after it was set.
                     _reconnectTimer = new Timer(async _ =>
                     {
                         _reconnectTimer = null;
                         await SafeStart();
-                    }, null, delay.GetValueOrDefault(), Timeout.Infinite);
+                    }, null, Timeout.Infinite, Timeout.Infinite);
+                    _reconnectTimer.Change(delay.GetValueOrDefault(), Timeout.Infinite);
                 }
             }
         }
