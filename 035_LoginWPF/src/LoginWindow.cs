@@ -61,7 +61,8 @@ namespace LoginWPF
 
         public string LoginToken { get; private set; } = string.Empty;
 
-        public CentralPointEntityForExcelAddIn CurrentCentralPoint { get; private set; }
+        /// <summary>An empty central point (no path) until a sign-in succeeds.</summary>
+        public CentralPointEntityForExcelAddIn CurrentCentralPoint { get; private set; } = new CentralPointEntityForExcelAddIn();
 
         public string LoginUserName { get; private set; }
 
