@@ -437,6 +437,7 @@ Partial Public Class Functions
                 ' A token refused before this one raised RequireInit; this session is new, so the
                 ' next Init keeps it.
                 GartaZosConfiguration.RequireInit = False
+                DataHelper.IsViewerOnly = user.IsViewerOnly
                 SetLoginContext(token, centralPoint, username, Nothing, user.ID, _productID, Nothing)
                 Thread.CurrentThread.CurrentCulture = CultureSettings.CaltetixDefaultCulture
                 ' As in Init: UserID must be set before the environment and catalog lists are filled.

@@ -236,6 +236,7 @@ namespace LoginWPF
                 LoginUserName = user.UserName;
                 LoginDomain = user.Domain;
                 UserId = user.ID;
+                Cyrino.Info.Helper.DataHelper.IsViewerOnly = user.IsViewerOnly;
                 if (!string.IsNullOrEmpty(centralPoint.WebURL))
                 {
                     LoginWebURL = centralPoint.WebURL;
