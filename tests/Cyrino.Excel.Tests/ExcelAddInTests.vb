@@ -173,6 +173,13 @@ Public Class ExcelAddInTests
     End Sub
 
     <Fact>
+    Public Sub ARefusedTokenGivesFalseAndAGoodOneAfterItASession()
+        Assert.False(_addIn.AuthenticateWithToken("officer", "no-such-token", "12345", "DEMO", _host.WebServerUrl))
+        Assert.True(_host.SignIn())
+        Assert.Equal("230", _addIn.DrataliaQuery("101", "ENV1", "", "S.Amount", "SUM", "R.Name", 0, False, "East", ".", False))
+    End Sub
+
+    <Fact>
     Public Sub LogoutEndsTheSessionAtTheServer()
         _addIn.Logout()
         Dim errorMessage As String = Nothing
@@ -363,6 +370,25 @@ Public Class ExcelAddInTests
     End Sub
 
     <Fact>
+    Public Sub AfterCacheResetAForcedValueIsReadFromTheServerAgain()
+        Dim queries = Function() _host.ServerLog.Where(Function(line) line.Contains("/ExcelQueryInitialize ")).Count()
+        Dim asked = queries()
+        Assert.Equal("70", _addIn.DrataliaQuery("101", "ENV1", "", "S.Amount", "SUM", "R.Name", 0, False, "North", ".", True))
+        Assert.True(Threading.SpinWait.SpinUntil(Function() queries() = asked + 1, 5000))
+
+        Answer("ManualCacheReset",
+            Sub(f)
+                Find(Of ComboBox)(f, "cboReference").SelectedIndex = 0
+                Click(f, "btnOK")
+            End Sub)
+        Answer("fMessageBox", Sub(f) Find(Of Panel)(f, "pnlButtons").Controls.Cast(Of Button)().First(Function(b) b.Text = "OK").PerformClick())
+        _addIn.DrataliaCacheReset(Refs)
+        ThrowDialogFailure()
+        Assert.Equal("70", _addIn.DrataliaQuery("101", "ENV1", "", "S.Amount", "SUM", "R.Name", 0, False, "North", ".", False))
+        Assert.True(Threading.SpinWait.SpinUntil(Function() queries() = asked + 2, 5000))
+    End Sub
+
+    <Fact>
     Public Sub PreferencesAndResourceTextsAndIcons()
         Answer("Preferences",
             Sub(f)
@@ -407,6 +433,12 @@ Public Class ExcelAddInTests
         ' One row is padded to the two a pivot table needs.
         Dim pivot = _addIn.getProcessADODBRecordSetForPivotTable(errorMessage, "ENV1", "101", "", "R.Name", "North", "R.Name,S.Amount", Nothing, Nothing, Nothing)
         Assert.Equal({"North|70", "|0"}, Rows(pivot))
+    End Sub
+
+    <Fact>
+    Public Sub MarkdownAndHtmlLinksGiveTheirTextAndAddress()
+        Assert.Equal(("Invoice 2", "http://docs.example/2"), _addIn.ExtractHyperlinkInfo("[Invoice 2](http://docs.example/2)"))
+        Assert.Equal(("Order 3", "http://docs.example/3"), _addIn.ExtractHyperlinkInfo("<a href=""http://docs.example/3"">Order 3</a>"))
     End Sub
 
     <Fact>
