@@ -279,9 +279,8 @@ namespace CentralPointServer
             if (process == null || dataSource == null)
                 return new GetProcessSqlStringResolvedResponse(null, process == null ? NotAvailable(r.ProcessId) : NotAuthorized(r.EnvironmentId));
 
-            var conditions = new[] { r.Query }.Where(c => !string.IsNullOrWhiteSpace(c)).Select(c => "(" + c + ")").ToList();
             var sql = process.GetSqlStatement(dataSource.DataSourceType, dataSource.FieldDelimiter)
-                .Replace(" where 1=2", conditions.Count > 0 ? " where " + string.Join(" and ", conditions) : string.Empty)
+                .Replace(" where 1=2", string.IsNullOrWhiteSpace(r.Query) ? string.Empty : " where (" + r.Query + ")")
                 .Replace("@LIB_", string.IsNullOrEmpty(dataSource.DatabaseSchemaName) ? string.Empty : dataSource.DatabaseSchemaName + ".");
             return new GetProcessSqlStringResolvedResponse(Resolve(environment.ID, sql), Ok());
         }
