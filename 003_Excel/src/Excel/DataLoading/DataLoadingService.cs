@@ -475,7 +475,7 @@ public class DataLoadingService
             {
                 // Written as a sortable timestamp with milliseconds, for example
                 // 2024-03-05T13:50:05.500.
-                value = dateTimeValue.ToString(System.Globalization.CultureInfo.InvariantCulture.DateTimeFormat.SortableDateTimePattern + ".fff");
+                value = dateTimeValue.ToString(System.Globalization.CultureInfo.InvariantCulture.DateTimeFormat.SortableDateTimePattern + ".fff", System.Globalization.CultureInfo.InvariantCulture);
             }
             else
             {
