@@ -45,10 +45,10 @@ namespace Wix.Common.UI
             if (_value != value)
             {
                 _value = value;
-                // Doubles ";" so the read side can undo it; the value is written as a secret so
-                // the engine keeps it out of logs.
+                // Doubles ";" so the read side can undo it; the value is written unformatted so
+                // the engine stores it as given.
                 var stringValue = value != null ? value.ToUnsecureString().Replace(";", ";;") : null;
-                _engine.SetVariableString(VariableName, stringValue, true);
+                _engine.SetVariableString(VariableName, stringValue, false);
                 return true;
             }
             return false;
