@@ -131,10 +131,10 @@ namespace Shared.Objects
 
         public static string AddPostFixBasedOnFixedLength(this string input, string postFix)
         {
-            // The result is at most 30 characters: 27 kept characters plus "_TK". For example, a
-            // 40-character input becomes 27 characters followed by "_TK".
-            input = input.Truncate(27);
-            input = input + "_TK";
+            // The result is at most 30 characters: the kept characters plus postFix. For example, a
+            // 40-character input with "_TK" becomes 27 characters followed by "_TK".
+            input = input.Truncate(Math.Max(0, 30 - (postFix?.Length ?? 0)));
+            input = input + postFix;
             return input;
         }
 
@@ -197,11 +197,15 @@ namespace Shared.Objects
                 throw new ArgumentNullException(nameof(oldValue));
             }
 
+            if (oldValue.Length == 0)
+            {
+                throw new ArgumentException("String cannot be of zero length.", nameof(oldValue));
+            }
+
             StringBuilder sb = new StringBuilder();
             int firstIndex = 0;
             // The search resumes after the inserted text, so a newValue that contains oldValue is
-            // not replaced again. An empty oldValue matches at every index. IndexOf then returns
-            // the same position each time, and the loop never reaches -1.
+            // not replaced again. An empty oldValue is rejected above.
             for (int currentIndex = str.IndexOf(oldValue, comparison);
                 currentIndex != -1;
                 currentIndex = str.IndexOf(oldValue, currentIndex, comparison)
