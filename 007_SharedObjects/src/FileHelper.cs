@@ -81,7 +81,7 @@ namespace Shared.Objects
                 }
             }
             // Only the final comma is removed; an empty list leaves just "[" and this throws.
-            jarray = jarray.Remove(jarray.Length - 2, 1);
+            jarray = jarray.Remove(jarray.Length - 1, 1);
             jarray += "]";
 
             var jarraryFile = JArray.Parse(jarray);
