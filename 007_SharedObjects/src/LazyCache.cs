@@ -260,15 +260,15 @@ namespace Shared.Objects
         }
 
         /// <summary>
-        /// This uses GetOrAdd, so the factory runs only when no entry exists yet; an entry already
-        /// present is kept as it is. The info argument is not used.
+        /// The factory runs every time and its result replaces any entry already present. The info
+        /// argument is not used.
         /// </summary>
         public void RefreshNow<T>(T info, string key, Func<T> addItemFactory, MemoryCacheEntryOptions policy)
         {
             // Refreshing always works on the key without a region, so regional entries are never
             // reached here.
             string regionName = null;
-            _lazyCache.GetOrAdd(GetItemKey(key, regionName), addItemFactory, policy);
+            _lazyCache.Add(GetItemKey(key, regionName), addItemFactory(), policy);
         }
     }
 }
