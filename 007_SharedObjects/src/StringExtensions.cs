@@ -33,8 +33,8 @@ namespace Shared.Objects
         }
 
         /// <summary>
-        /// Returns null if either argument is null. The offset is the zone's offset at the current
-        /// moment, so a date on the other side of a daylight-saving change still gets today's
+        /// Returns null if either argument is null. The offset is the zone's offset at the given
+        /// moment, so a date on the other side of a daylight-saving change gets its own
         /// offset.
         /// </summary>
         public static DateTimeOffset? ApplyTimeZoneOffSet(DateTimeOffset? dateTime, string timeZoneID)
@@ -43,7 +43,7 @@ namespace Shared.Objects
             {
                 var timeZone = TimeZoneInfo.FindSystemTimeZoneById(timeZoneID);
 
-                return dateTime.Value.ToOffset(timeZone.GetUtcOffset(DateTime.UtcNow));
+                return dateTime.Value.ToOffset(timeZone.GetUtcOffset(dateTime.Value));
             }
 
             return null;
@@ -53,7 +53,7 @@ namespace Shared.Objects
         {
             var timeZone = TimeZoneInfo.FindSystemTimeZoneById(timeZoneID);
 
-            return dateTime.ToOffset(timeZone.GetUtcOffset(DateTime.UtcNow));
+            return dateTime.ToOffset(timeZone.GetUtcOffset(dateTime));
         }
 
         /// <summary>
