@@ -20,9 +20,9 @@ namespace Shared.Objects
             //Timeout hasn't been set or task has completed, so return task
             if (task.IsCompleted || millisecondsTimeout < 0 || millisecondsTimeout == Timeout.Infinite)
             {
-                // With no timeout this blocks until the task finishes. A faulted task throws
-                // AggregateException here rather than the inner exception.
-                return task.Result;
+                // With no timeout this waits asynchronously until the task finishes. A faulted
+                // task throws the inner exception here.
+                return await task.ConfigureAwait(false);
             }
 
             // The delay is never cancelled, and on timeout the original task keeps running
@@ -30,7 +30,7 @@ namespace Shared.Objects
             await Task.WhenAny(new Task[] { task, Task.Delay(millisecondsTimeout) }).ConfigureAwait(false);
 
             if (task.IsCompleted)
-                return task.Result;
+                return await task.ConfigureAwait(false);
 
             throw new TimeoutException();
         }
