@@ -73,10 +73,14 @@ namespace Shared.Objects
 
       if (result.Outcome == OutcomeType.Failure)
       {
+        if (result.FinalException == null)
+        {
+          return result.FinalHandledResult;
+        }
         throw result.FinalException;
       }
-      // When the tries run out and the last result still matches, the outcome is still a success,
-      // so that bad value is returned rather than an exception.
+      // When the tries run out and the last result still matches, that bad value is returned
+      // rather than an exception.
       return result.Result;
     }
 
