@@ -82,7 +82,7 @@ namespace ORMModels.DomainModels
         public override bool Equals(object obj)
         {
             // Equals defers to the == operator, so Equals, ==, != and GetHashCode all compare the
-            // same concatenated text.
+            // same group and process texts.
             return obj != null && obj is GroupProcessAuthorizationId && this == (GroupProcessAuthorizationId)obj;
         }
         /// <summary>
@@ -91,9 +91,12 @@ namespace ORMModels.DomainModels
         /// <returns> A hash code for the current <see cref="GroupProcessAuthorizationId"/></returns>
         public override int GetHashCode()
         {
-            // Hashes the same concatenated text that == compares, so two equal instances always
+            // Hashes the same group and process texts that == compares, so two equal instances always
             // give equal hash codes.
-            return (Id + ProcessId.ToString()).GetHashCode();
+            unchecked
+            {
+                return (Id + string.Empty).GetHashCode() * 31 + ProcessId.ToString().GetHashCode();
+            }
         }
         #endregion
 
@@ -113,9 +116,9 @@ namespace ORMModels.DomainModels
             if (obj1 is null || obj2 is null)
                 return false;
 
-            // Compares the group text joined directly to the process text, with no separator
-            // between them.
-            if ((obj1.Id + obj1.ProcessId.ToString()).Equals(obj2.Id + obj2.ProcessId.ToString()))
+            // Compares the group text and the process text each on its own.
+            if ((obj1.Id + string.Empty).Equals(obj2.Id + string.Empty)
+                && obj1.ProcessId.ToString().Equals(obj2.ProcessId.ToString()))
                 return true;
 
             return false;
