@@ -77,8 +77,8 @@ namespace ORMModels.DomainModels
             newDataSource.IsActive = isActive;
             newDataSource.IsDynamicData = isDynamic;
             newDataSource.StoreProcedure = oldDataSource.StoreProcedure;
-            // Copied as is; DateTrackingTableID still holds the old table ID, as the table map is
-            // built later.
+            // Copied as is; DateTrackingTableID is remapped to the new table ID once the table map
+            // is built.
             newDataSource.DateTrackingFieldName = oldDataSource.DateTrackingFieldName;
             newDataSource.DateTrackingTableID = oldDataSource.DateTrackingTableID;
             newDataSource.TrackingType = oldDataSource.TrackingType;
@@ -93,6 +93,12 @@ namespace ORMModels.DomainModels
                 _tableDictionary.Add(dop_entry.Key, newTableFromDSID);
                 var newTable = new OlapDataSourceTable(dop_entry.Value, newTableFromDSID, newDataSource.ID);
                 newDataSource.Tables.Add(newTable.ID, newTable);
+            }
+
+            string _newDateTrackingTableID;
+            if (oldDataSource.DateTrackingTableID != null && _tableDictionary.TryGetValue(oldDataSource.DateTrackingTableID, out _newDateTrackingTableID))
+            {
+                newDataSource.DateTrackingTableID = _newDateTrackingTableID;
             }
 
             //Add OlapDataSourceFields
