@@ -63,19 +63,22 @@ namespace ORMModels.DomainModels
             this.Width = width;
             this.DisplayedCalcul = displayedCalcul;
             this.ResolvedCalcul = resolvedCalcul;
-            // The format reuses the field's id, so there is one format per field. Only the listed
-            // members are copied: CustomFormat, DisplayUnits and NegativeFormat fall back to their
-            // defaults.
+            // The format reuses the field's id, so there is one format per field. CustomFormat,
+            // DisplayUnits and NegativeFormat are copied as well.
             this.Format = new ReportCustomCalculFieldFormat(id, reportId, customCalculId, format.CategoryType, format.CountrySymbolCode, format.DateFormat,
-                format.TimeFormat, format.DecimalPlaces, format.LeadingZero, format.IsCentury);
-            // A null list is treated as empty. A null Description throws here because there is no
-            // ?. guard, unlike in ReportItem.
+                format.TimeFormat, format.DecimalPlaces, format.LeadingZero, format.IsCentury)
+            {
+                CustomFormat = format.CustomFormat,
+                DisplayUnits = format.DisplayUnits,
+                NegativeFormat = format.NegativeFormat
+            };
+            // A null list is treated as empty. A null Description stays null, as in ReportItem.
             foreach (MultilangResourceEntity res in resources.OrEmptyIfNull())
             {
                 MultiLangResources.Add(new MultilangResourceEntity
                 {
                     ID = Guid.NewGuid().ToString(),
-                    Description = res.Description.Replace(oldReportId, reportId),
+                    Description = res.Description?.Replace(oldReportId, reportId),
                     LanguageId = res.LanguageId,
                     ProcessId = reportId,
                     RefId = id,
