@@ -57,9 +57,9 @@ namespace ORMModels.DomainModels
 
         public override int GetHashCode()
         {
-            // Must agree with ==: hashes the same user-plus-process concatenation. A null
+            // Must agree with ==: hashes the user and process parts with a separator. A null
             // ProcessId throws here.
-            return (this.Id?.ToString() + this.ProcessId.ToString()).GetHashCode();
+            return (this.Id?.ToString() + " " + this.ProcessId.ToString()).GetHashCode();
         }
 
         public static bool operator ==(UserProcessAuthorizationId obj1, UserProcessAuthorizationId obj2)
@@ -67,8 +67,8 @@ namespace ORMModels.DomainModels
             if (Object.ReferenceEquals(obj1, null) && Object.ReferenceEquals(obj2, null)) return true;
             if (Object.ReferenceEquals(obj1, null) || Object.ReferenceEquals(obj2, null)) return false;
 
-            // Compares concatenations without a separator, so "u1"+"23" equals "u12"+"3".
-            if ((obj1.Id?.ToString() + obj1.ProcessId.ToString()).Equals(obj2.Id?.ToString() + obj2.ProcessId.ToString()))
+            // Compares the user part and the process part separately.
+            if (string.Equals(obj1.Id?.ToString(), obj2.Id?.ToString()) && obj1.ProcessId.ToString().Equals(obj2.ProcessId.ToString()))
                 return true;
             return false;
         }
