@@ -162,7 +162,8 @@ namespace ORMModels.ViewModels
                 Fields = new List<OlapDataSourceField>(),
                 IsActive = this.IsActive,
                 IsDynamicData = this.IsDynamicData,
-                IsGroupBy = this.IsGroupBy
+                IsGroupBy = this.IsGroupBy,
+                StoreProcedure = this.StoreProcedure
             };
             return entity;
         }
