@@ -54,8 +54,8 @@ public class DetectCompleteEventHandler : IEventHandler<DetectCompleteEventArgs>
             throw new ArgumentNullException(nameof(args));
         }
         var wixBundleName = _wixBuiltInVariablesRepository.WixBundleName;
-        // Shutdown is requested inside the loop, so a later failing condition would show its own
-        // dialog too; the code after the loop still runs afterwards.
+        // Shutdown is requested inside the loop and the handler returns, so later conditions and
+        // the code after the loop do not run.
         foreach (var condition in LaunchCondition.Conditions)
         {
             if (!engine.EvaluateCondition(condition.ConditionValue))
@@ -67,6 +67,7 @@ public class DetectCompleteEventHandler : IEventHandler<DetectCompleteEventArgs>
                 _consoleLogger.WriteLog(message);
                 // 1602 is the code used for every user or condition cancellation in this handler.
                 _interactionService.Shutdown(1602);
+                return;
             }
         }
 
@@ -119,7 +120,7 @@ public class DetectCompleteEventHandler : IEventHandler<DetectCompleteEventArgs>
                 }
                 else
                 {
-                    PlanAction(command);
+                    _wizardViewModel.PlanLaunchAction();
                 }
                 break;
 
