@@ -72,7 +72,7 @@ public abstract class PageViewModel : BindableBase
                 LaunchAction.Install => "Wizard_InstallButtonText",
                 LaunchAction.Uninstall => "Wizard_UninstallButtonText",
                 LaunchAction.UpdateReplace => "Wizard_UpdateButtonText",
-                _ => NextButtonText,
+                _ => _nextButtonText,
             };
         }
 
