@@ -96,12 +96,12 @@ namespace Wix.ExcelAddIn.UI
                 var workingAreaWidth = (int)Math.Floor(workingArea.Width * dpiScalingFactor);
                 var workingAreaHeight = (int)Math.Floor(workingArea.Height * dpiScalingFactor);
 
-                // Example: a working area 3840 wide at 150% scales to 2560. A 600-wide window
-                // scales to 400, giving Left = (2560 - 400) / 2 = 1080 plus the scaled left offset
+                // Example: a working area 3840 wide at 150% scales to 2560. A window 400 wide in
+                // device-independent units gives Left = (2560 - 400) / 2 = 1080 plus the scaled left offset
                 // of the working area.
-                Left = ((workingAreaWidth - newWindowWidth * dpiScalingFactor) / 2 +
+                Left = ((workingAreaWidth - newWindowWidth) / 2 +
                                 workingArea.Left * dpiScalingFactor);
-                Top = ((workingAreaHeight - newWindowHeight * dpiScalingFactor) / 2 +
+                Top = ((workingAreaHeight - newWindowHeight) / 2 +
                                 workingArea.Top * dpiScalingFactor);
             }
             catch
