@@ -33,9 +33,8 @@ public class BISqlUserDefinedDataTypesMetaData : IEquatable<BISqlUserDefinedData
             var hash = 27;
             hash = 13 * hash + Catalog.GetHashCode();
             hash = 13 * hash + Schema.GetHashCode();
-            // The hash is case-sensitive but Equals is not, so names differing only in case can
-            // fail as dictionary or set keys.
-            hash = 13 * hash + UserDefinedDataTypeName.GetHashCode();
+            // The name is hashed without regard to case, in the same way that Equals compares it.
+            hash = 13 * hash + StringComparer.InvariantCultureIgnoreCase.GetHashCode(UserDefinedDataTypeName);
             return hash;
         }
     }
