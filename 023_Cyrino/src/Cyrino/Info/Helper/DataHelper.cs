@@ -175,7 +175,7 @@ namespace Cyrino.Info.Helper
             switch (dataSource.DataSourceType)
             {
                 case DataSourceType.ACCESS:
-                    return "IIf(" + FormatFieldWithBrackets(column, dataSource, false) + "is Null," + valueIfNull + "," + FormatFieldWithBrackets(column, dataSource, false) + ")";
+                    return "IIf(" + FormatFieldWithBrackets(column, dataSource, false) + " is Null," + valueIfNull + "," + FormatFieldWithBrackets(column, dataSource, false) + ")";
                 case DataSourceType.ORACLE:
                     // A literal zero keeps numeric COALESCE on Oracle; any other value casts the
                     // column to NCHAR and prefixes the value with N to make both arguments
