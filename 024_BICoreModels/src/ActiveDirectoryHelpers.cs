@@ -148,9 +148,9 @@ public static class ActiveDirectoryHelpers
 
         if (useSSL)
         {
-            // In the SSL branch the context is opened with Negotiate. The other branch uses the
+            // In the SSL branch the context is opened with Negotiate and SSL. The other branch uses the
             // default context options.
-            using var domainContext = new PrincipalContext(ContextType.Domain, serverName, domainFormat, ContextOptions.Negotiate, userName, passwd);
+            using var domainContext = new PrincipalContext(ContextType.Domain, serverName, domainFormat, ContextOptions.Negotiate | ContextOptions.SecureSocketLayer, userName, passwd);
             using var searcher = new PrincipalSearcher(new UserPrincipal(domainContext));
             if (string.IsNullOrEmpty(searchPattern))
             {
@@ -290,7 +290,7 @@ public static class ActiveDirectoryHelpers
         if (useSSL)
         {
             using var groupContext = new PrincipalContext(ContextType.Domain, serverName,
-                string.Join(",", groupArray), ContextOptions.Negotiate, userName, passwd);
+                string.Join(",", groupArray), ContextOptions.Negotiate | ContextOptions.SecureSocketLayer, userName, passwd);
             using var searcher = new PrincipalSearcher(new UserPrincipal(groupContext));
             if (string.IsNullOrEmpty(searchPattern))
             {
@@ -454,7 +454,7 @@ public static class ActiveDirectoryHelpers
         {
             using var rootEntry = new DirectoryEntry("LDAP://" + serverName + "/RootDSE", userName, password, AuthenticationTypes.SecureSocketsLayer);
             string configNC = rootEntry.Properties["configurationNamingContext"][0].ToString();
-            using var searchRoot = new DirectoryEntry("LDAP://" + serverName + "/cn=Partitions," + configNC, userName, password);
+            using var searchRoot = new DirectoryEntry("LDAP://" + serverName + "/cn=Partitions," + configNC, userName, password, AuthenticationTypes.SecureSocketsLayer);
             using var mySearcher = new DirectorySearcher(searchRoot);
             mySearcher.SearchScope = SearchScope.OneLevel;
             // The filter is formatted with the product's fixed culture, so the output does not
@@ -525,7 +525,7 @@ public static class ActiveDirectoryHelpers
             }
             if (useSSL)
             {
-                using var domainContext = new PrincipalContext(ContextType.Domain, serverName, domainFormat, ContextOptions.Negotiate, userName, passwd);
+                using var domainContext = new PrincipalContext(ContextType.Domain, serverName, domainFormat, ContextOptions.Negotiate | ContextOptions.SecureSocketLayer, userName, passwd);
                 using var searcher = new PrincipalSearcher(new UserPrincipal(domainContext));
                 UserPrincipal user = new UserPrincipal(domainContext) { SamAccountName = userName };
                 searcher.QueryFilter = user;
@@ -581,7 +581,7 @@ public static class ActiveDirectoryHelpers
         {
             if (useSSL)
             {
-                using var domainContext = new PrincipalContext(ContextType.Domain, serverName, domainFormat, ContextOptions.Negotiate, userName, passwd);
+                using var domainContext = new PrincipalContext(ContextType.Domain, serverName, domainFormat, ContextOptions.Negotiate | ContextOptions.SecureSocketLayer, userName, passwd);
                 using var searcher = new PrincipalSearcher(new UserPrincipal(domainContext));
                 UserPrincipal user = new UserPrincipal(domainContext) { SamAccountName = userName, Enabled = true };
                 searcher.QueryFilter = user;
