@@ -222,6 +222,9 @@ namespace BICoreModels.BusinessEntities
             cpe.SmtpEnableSsl = SmtpEnableSsl;
             cpe.SmtpClientID = SmtpClientID;
             cpe.SmtpClientSecret = SmtpClientSecret;
+            cpe.SmtpPort = SmtpPort;
+            cpe.SmtpClientSecretExpiration = SmtpClientSecretExpiration;
+            cpe.SmtpClientSecretExpirationNotification = SmtpClientSecretExpirationNotification;
             cpe.SmtpTokenEndpoint = SmtpTokenEndpoint;
             cpe.SmtpScopes = SmtpScopes;
             cpe.DatabaseVersion = DatabaseVersion;
