@@ -53,11 +53,11 @@ namespace BICoreModels.BusinessEntities
         #region Base
 
         /// <summary>
-        /// Path, Description and ID are not copied into the clone.
+        /// Path, Description and ID are copied into the clone.
         /// </summary>
         public override object Clone()
         {
-            CentralPointSettingsEntity o = new CentralPointSettingsEntity() { IsDefault = this.IsDefault, Name = this.Name, Username = this.Username,Password= this.Password, WebURL= this.WebURL };
+            CentralPointSettingsEntity o = new CentralPointSettingsEntity() { IsDefault = this.IsDefault, Name = this.Name, Username = this.Username,Password= this.Password, WebURL= this.WebURL, Path = this.Path, Description = this.Description, ID = this.ID };
             return o;
         }
 		#endregion
