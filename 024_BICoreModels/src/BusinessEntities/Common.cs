@@ -466,13 +466,13 @@ namespace BICoreModels.BusinessEntities
                 if (result == null)
                 {
                     result = new PivotClauseEntity();
-                    base.Add<IPivot_clause>(result);
+                    base.Add<IPivot_clause>(result, false);
                 }
                 return result;
             }
             set
             {
-                base.Add<IPivot_clause>(value);
+                base.Add<IPivot_clause>(value, false);
             }
         }
 
