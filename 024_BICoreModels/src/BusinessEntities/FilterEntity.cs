@@ -73,6 +73,7 @@ namespace BICoreModels.BusinessEntities
                         case OperatorEnum.ISNOTNULL:
                             return string.Empty;
                         case OperatorEnum.LIKE:
+                        case OperatorEnum.NOTLIKE:
                             if (_value.Contains("*"))
                             {
                                 return _value.Replace("*", "%");
