@@ -188,13 +188,13 @@ namespace BICoreModels.BusinessEntities
                     match = regexIllegalBegin.Match(filterText);
                     while (match.Success)
                     {
-                        filterText = filterText.Replace(match.Value.Substring(1, 1), oper + " ");
+                        filterText = filterText.Substring(0, match.Index + 1) + oper + " " + filterText.Substring(match.Index + 2);
                         match = regexIllegalBegin.Match(filterText);
                     }
                     match = regexIllegalEnd.Match(filterText);
                     while (match.Success)
                     {
-                        filterText = filterText.Replace(match.Value.Substring(1, 1), " " + oper);
+                        filterText = filterText.Substring(0, match.Index + 1) + " " + oper + filterText.Substring(match.Index + 2);
                         match = regexIllegalEnd.Match(filterText);
                     }
                 }
@@ -326,10 +326,12 @@ namespace BICoreModels.BusinessEntities
                         groupList.Add(filter);
                         if (bracketGroupStack.Count > 0)
                         {
-                            groupList = (List<FilterEntity>)bracketGroupStack.Pop().Filters;
+                            bracketFilterGroup = bracketGroupStack.Pop();
+                            groupList = (List<FilterEntity>)bracketFilterGroup.Filters;
                         }
                         else
                         {
+                            bracketFilterGroup = null;
                             groupList = originalGroupList;
                         }
                     }
@@ -420,6 +422,11 @@ namespace BICoreModels.BusinessEntities
                 if (filter.FieldKey.Contains(tokenPair.Key))
                 {
                     filter.FieldKey = filter.FieldKey.Replace(tokenPair.Key, tokenPair.Value);
+                    _filterSqlTokens.Remove(tokenPair.Key);
+                }
+                if (value.Contains(tokenPair.Key))
+                {
+                    filter.Value = value = value.Replace(tokenPair.Key, tokenPair.Value);
                     _filterSqlTokens.Remove(tokenPair.Key);
                 }
             }
