@@ -65,7 +65,7 @@ namespace BICoreModels.BusinessEntities
         /// </summary>
         public InstallationTemplateScriptEntity(string dataSourceID, string environmentID, SQLScriptEntity script, bool isSuccess, string errorMessage)
         {
-            DataSourceID = script.DataSourceId;
+            DataSourceID = dataSourceID;
             EnvironmentID = environmentID;
             ID = script.ID;
             IsSpecialScriptForTemplate = script.IsSpecialScriptForTemplate;
