@@ -195,8 +195,8 @@ namespace BICoreModels.BusinessEntities
         }
 
         /// <summary>
-        /// Unlike the other mappings, this one matches "ByteArray" and "CharArray", so "Byte[]" and
-        /// "Char[]" throw here.
+        /// Unlike the other mappings, this one also matches "ByteArray" and "CharArray", besides
+        /// "Byte[]" and "Char[]".
         /// </summary>
         public string ConvertDotNetToSnowflake()
         {
@@ -211,8 +211,10 @@ namespace BICoreModels.BusinessEntities
                 case "Byte": return "NUMBER";
                 case "Single":
                 case "Double": return "FLOAT";
+                case "Byte[]":
                 case "ByteArray": return "BINARY";
                 case "String":
+                case "Char[]":
                 case "CharArray": return "VARCHAR";
                 case "Guid": return "VARCHAR";
                 case "Boolean": return "BOOLEAN";
