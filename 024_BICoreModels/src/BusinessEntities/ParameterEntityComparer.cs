@@ -34,9 +34,9 @@ namespace BICoreModels.BusinessEntities
             {
                 return 0;
             }
-            // Hashes the untrimmed name, so "A" and "A " compare equal but usually hash
-            // differently and can be missed in a hash set.
-            return p.Name.GetHashCode();
+            // Hashes the trimmed name, so "A" and "A " compare equal and hash
+            // the same in a hash set.
+            return p.Name.Trim().GetHashCode();
         }
     }
 }
