@@ -550,10 +550,15 @@ namespace BICoreModels.BusinessEntities
                                      && (!string.IsNullOrEmpty(e.TableAlias) ? e.TableAlias : e.TableName) != this.FactTableAlias
 									select e)
 				{
-					// These extra tables are added by name without alias or quoting, unlike the
+					// These extra tables are added by name and alias without quoting, unlike the
 					// joined tables above.
 					sOut.Append(",@LIB_");
 					sOut.Append(tbl.TableName);
+					if (!string.IsNullOrEmpty(tbl.TableAlias) && tbl.TableAlias != tbl.TableName)
+					{
+						sOut.Append(' ');
+						sOut.Append(tbl.TableAlias);
+					}
 				}
 			}
 
@@ -588,7 +593,7 @@ namespace BICoreModels.BusinessEntities
 											  select t) // Skip client calculation fields for this query.
 				{
 					// A "*SERVER" field with no calculation has nothing to select and is skipped,
-					// but the group by loop below still lists it.
+					// here and in the group by loop below.
 					if (oFld.TableAlias == "*SERVER" && string.IsNullOrEmpty(oFld.Calculation))
 					{
 						continue;
@@ -703,10 +708,14 @@ namespace BICoreModels.BusinessEntities
 				if (Fields.Count > 0)
 				{
 					var isFirst = true;
-					// Only client-calculated fields are left out here; server calculations are
-					// grouped by their expression text.
+					// Client-calculated fields and server fields without calculation are left out
+					// here; server calculations are grouped by their expression text.
 					foreach (IProcessField oFld in from t in Fields where !IsUserCalculatedColumnField(t.DataFieldTypeGroup) select t)
 					{
+						if (oFld.TableAlias == "*SERVER" && string.IsNullOrEmpty(oFld.Calculation))
+						{
+							continue;
+						}
 						if (isFirst)
 						{
 							isFirst = false;
@@ -715,7 +724,7 @@ namespace BICoreModels.BusinessEntities
 						{
 							sb.Append(',');
 						}
-						sb.Append(oFld.TableAliasDotFieldNameOrCalculation);
+						sb.Append(ReplaceReservedWordsForCalculations(oFld.TableAlias == "*SERVER" ? oFld.TableAliasDotFieldNameOrCalculation : ReplaceReservedWords(oFld.TableAliasDotFieldNameOrCalculation, dataSourceType, delimiter), dataSourceType, delimiter));
 					}
 				}
 			}//groupby
@@ -1000,9 +1009,14 @@ namespace BICoreModels.BusinessEntities
             {
                 return withAlias ? fld.TableAliasDotFieldNameOrCalculationWithAlias : fld.TableAliasDotFieldNameOrCalculation;
             }
-            // The name with its alias is passed, so for a plain column the alias text is kept only
-            // as far as it sits before a second dot.
-            return ReplaceReservedWords(fld.TableAliasDotFieldNameOrCalculationWithAlias, dsType, delimiter);
+            // The name is quoted without its alias, and the alias text is then added back as given.
+            string plain = fld.TableAliasDotFieldNameOrCalculation;
+            string full = fld.TableAliasDotFieldNameOrCalculationWithAlias;
+            if (!string.IsNullOrEmpty(plain) && full.StartsWith(plain, StringComparison.Ordinal))
+            {
+                return ReplaceReservedWords(plain, dsType, delimiter) + (withAlias ? full.Substring(plain.Length) : string.Empty);
+            }
+            return ReplaceReservedWords(full, dsType, delimiter);
         }//ReplaceReservedWords
 
 		/// <summary>
