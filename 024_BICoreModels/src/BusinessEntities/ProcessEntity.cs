@@ -150,9 +150,8 @@ public class BIProcess
     // Recursive function to reorder JoinEntities based on nested JoinLineEntities
     public void ReorderProcessJoinsRecursive(List<ProcessJoin> joins, List<ProcessJoin> orderedJoins, string fromTable)
     {
-        // Every pass scans the whole list from the start, so a join linked from several aliases
-        // can be added more than once, and a cycle between aliases recurses until the stack
-        // overflows.
+        // Every pass scans the whole list from the start; joins already in the ordered list are
+        // skipped, so each join is added at most once and a cycle between aliases ends.
         foreach (var item in joins)
         {
             // Joins with a null or empty JoinLines list are never added, so they drop out of the
@@ -161,7 +160,7 @@ public class BIProcess
             {
                 // A join is picked when any of its lines starts at the current alias; the join's
                 // own FromTableAlias property is not consulted.
-                if (item.JoinLines.Any(j => j.FromTableAlias == fromTable))
+                if (!orderedJoins.Contains(item) && item.JoinLines.Any(j => j.FromTableAlias == fromTable))
                 {
                     // Found a join with the specified FromTableAlias, add it to the ordered list
                     orderedJoins.Add(item);
