@@ -23,7 +23,8 @@ namespace BICoreModels.BusinessEntities
                 DefaultValue = DefaultValue,
                 Name = Name,
                 PromptOnField = PromptOnField,
-                DataType = DataType
+                DataType = DataType,
+                Description = Description
             };
         }
     }
