@@ -103,7 +103,7 @@ namespace BICoreModels.BusinessEntities
             return string.Compare(Guid, objKey.Guid) == 0;
         }
 
-        public override int GetHashCode() => base.GetHashCode();
+        public override int GetHashCode() => Guid == null ? 0 : StringComparer.CurrentCulture.GetHashCode(Guid);
 
         public static bool Equals(object objA, object objB)
         {
