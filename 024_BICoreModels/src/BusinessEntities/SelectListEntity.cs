@@ -50,7 +50,7 @@ namespace BICoreModels.BusinessEntities
         {
             if (!string.IsNullOrEmpty(table_name))
             {
-                ItemTextEntity item = new ItemTextEntity(string.Format("{0}.{1}", table_name, star.ToString()));
+                ItemTextEntity item = new ItemTextEntity(string.Format("{0}.{1}", table_name, star == ALLColumn.ALL ? "*" : string.Empty));
                 Add(item);
             }
         }
