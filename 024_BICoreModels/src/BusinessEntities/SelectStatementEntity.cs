@@ -24,7 +24,7 @@ namespace BICoreModels.BusinessEntities
             get
             {
                 StringBuilder builder = new StringBuilder();
-                builder.Append((ALL_DISTINCT != ALL_DISTINCT.NONE) ? ((ALL_DISTINCT == ALL_DISTINCT.ALL) ? "* " : string.Empty) : string.Empty);
+                builder.Append((ALL_DISTINCT != ALL_DISTINCT.NONE) ? ((ALL_DISTINCT == ALL_DISTINCT.ALL) ? "ALL " : "DISTINCT ") : string.Empty);
                 builder.Append(!string.IsNullOrEmpty(_top) ? _top + " " : string.Empty);
 
                 string select_list = GetStatement(OrderedItems);
@@ -122,7 +122,7 @@ namespace BICoreModels.BusinessEntities
 
         public void Top(String topExpression, PERCENT percent, WITH_TIES with_ties)
         {
-            _top = String.Format("{0} {1}{2}{3}", "TOP", (!String.IsNullOrEmpty(topExpression)) ? "(" + topExpression + ")" : String.Empty, "PERCENT", "WITH TIES");
+            _top = String.Format("{0} {1} {2} {3}", "TOP", (!String.IsNullOrEmpty(topExpression)) ? "(" + topExpression + ") " : String.Empty, "PERCENT", "WITH TIES");
         }
         #endregion
 
