@@ -150,8 +150,8 @@ namespace BICoreModels.BusinessEntities
             {
                 int hash = 17;
                 hash = hash * 23 + FromField.GetHashCode();
-                hash = hash * 23 + Value.GetHashCode();
-                hash = hash * 23 + SecondValue.GetHashCode();
+                hash = hash * 23 + (Value ?? string.Empty).GetHashCode();
+                hash = hash * 23 + (SecondValue ?? string.Empty).GetHashCode();
                 hash = hash * 23 + Operator.GetHashCode();
                 return hash;
             }
