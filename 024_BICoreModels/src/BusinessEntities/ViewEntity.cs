@@ -1647,8 +1647,8 @@ namespace BICoreModels.BusinessEntities
 
 
         /// <summary>
-        /// tmpReturn starts empty and is only appended to when it is already non-empty, so as
-        /// written this method always returns the empty string.
+        /// tmpReturn starts empty and is filled only when the current group is sorted and its
+        /// field resolves; otherwise this method returns the empty string.
         /// </summary>
         public string GetOrderBy(DataSourceType dataSourceType)
         {
@@ -1662,9 +1662,10 @@ namespace BICoreModels.BusinessEntities
                     case BasicSortOrderEnum.Ascending:
                     case BasicSortOrderEnum.Descending:
                         IProcessField tmpField = GetField(tempViewGroup.FieldKey);
-                        if (tmpField != null && !string.IsNullOrEmpty(tmpReturn))
+                        if (tmpField != null)
                         {
-                            tmpReturn += " " + tempViewGroup.SortOrder.ToString();
+                            tmpReturn = tmpField.TableAliasDotFieldNameOrCalculation;
+                            tmpReturn += " " + (tempViewGroup.SortOrder == BasicSortOrderEnum.Ascending ? Shared.Objects.Settings.Ascending : Shared.Objects.Settings.Descending);
                         }
                         break;
                 }
@@ -1805,16 +1806,16 @@ namespace BICoreModels.BusinessEntities
                 {
                     foreach (var tmpPivotEntity in Pivots)
                     {
-                        // The comma is added before checking whether the field resolves, so fields
-                        // that do not resolve can leave doubled or trailing commas.
-                        if (!string.IsNullOrEmpty(tmpSelectFromPivot))
-                        {
-                            tmpSelectFromPivot += ",";
-                        }
-
+                        // The comma is added only for fields that resolve, so fields that do not
+                        // resolve are skipped without leaving extra commas.
                         var tmpField = GetField(tmpPivotEntity.FieldKey);
                         if (tmpField != null)
                         {
+                            if (!string.IsNullOrEmpty(tmpSelectFromPivot))
+                            {
+                                tmpSelectFromPivot += ",";
+                            }
+
                             tmpSelectFromPivot += tmpField.TableAliasDotFieldNameOrCalculationWithAlias;
                         }
                     }
@@ -1890,9 +1891,8 @@ namespace BICoreModels.BusinessEntities
             foreach (ViewColumnEntity tempColumn in Columns)
             {
                 tmpField = Process.GetField(tempColumn.FieldKey);
-                // tmpField is used here before the null check below, so every column must resolve
-                // to a field.
-                if (!ProcessEntity.IsMeasureField(tmpField.DataFieldTypeGroup))
+                // A column whose field does not resolve is counted as a non-measure column.
+                if (tmpField == null || !ProcessEntity.IsMeasureField(tmpField.DataFieldTypeGroup))
                 {
                     count = count + 1;
                     continue;
