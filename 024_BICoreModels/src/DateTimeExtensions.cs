@@ -14,10 +14,10 @@ namespace BICoreModels
                 if ( dateTime.HasValue )
                 {
                     TimeZoneInfo userTimeZoneInfo = ResolveTimeZone( timeZoneID );
-                    // The offset is taken for the current instant, not for dateTime, so a date on
-                    // the other side of a DST change gets today's offset. Example: a January date
-                    // read in July in a zone at UTC-4 in summer is shown at -4, not -5.
-                    return dateTime.Value.ToOffset( userTimeZoneInfo.GetUtcOffset( DateTime.UtcNow ) );
+                    // The offset is taken for the instant of dateTime, so a date on the other
+                    // side of a DST change gets the offset valid at that date. Example: a January
+                    // date read in July in a zone at UTC-4 in summer is shown at -5.
+                    return dateTime.Value.ToOffset( userTimeZoneInfo.GetUtcOffset( dateTime.Value ) );
                 }
             }
 
@@ -27,7 +27,7 @@ namespace BICoreModels
         public static DateTimeOffset ApplyTimeZoneOffSet( DateTimeOffset dateTime, string timeZoneID )
         {
             TimeZoneInfo userTimeZoneInfo = ResolveTimeZone( timeZoneID );
-            return dateTime.ToOffset( userTimeZoneInfo.GetUtcOffset( DateTime.UtcNow ) );
+            return dateTime.ToOffset( userTimeZoneInfo.GetUtcOffset( dateTime ) );
         }
 
         /// <summary>
