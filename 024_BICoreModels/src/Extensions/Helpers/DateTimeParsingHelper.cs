@@ -11,9 +11,9 @@ namespace BICoreModels.Extensions.Helpers
     public static class DateTimeParsingHelper
     {
         /// <summary>
-        /// The order of the formats does not matter to TryParseExact; hh is the 12-hour field.
+        /// The order of the formats does not matter to TryParseExact; HH is the 24-hour field.
         /// </summary>
-        static readonly string[] DateTypeFormats = new [] { "yyyy-MM-dd", "yyyyMMdd", "yyyy-MM-ddThh:mm:ss.fffZ", "MM/dd/yyyy" };
+        static readonly string[] DateTypeFormats = new [] { "yyyy-MM-dd", "yyyyMMdd", "yyyy-MM-ddTHH:mm:ss.fffZ", "MM/dd/yyyy" };
 
         public static bool TryParseStringToDate(string value, string formatValueType, out DateTime dateTimeValue)
         {
