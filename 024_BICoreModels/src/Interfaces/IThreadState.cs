@@ -17,12 +17,13 @@ namespace BICoreModels.Interfaces
 
         private List<T> _datalist = new List<T>();
         private List<NextBlockState> _statelist = new List<NextBlockState>();
+        private readonly object _sync = new object();
         /// <summary>
-        /// Public mutable flags with no synchronization around them.
+        /// Public mutable flags; volatile so that a write on one thread is seen by the other.
         /// </summary>
-        public bool LoadEnded = false;
-        public bool ForceClose = false;
-        public bool EndOfRecords = false;
+        public volatile bool LoadEnded = false;
+        public volatile bool ForceClose = false;
+        public volatile bool EndOfRecords = false;
 
         public Exception LoadingException { get; set; }
 
@@ -32,14 +33,20 @@ namespace BICoreModels.Interfaces
         public void CreateBlock()
         {
             var state = NextBlockState.Started;
-            _statelist.Add(state);
+            lock (_sync)
+            {
+                _statelist.Add(state);
+            }
         }
 
         public void Add(T data)
         {
-            _datalist.Add(data);
-            // Throws if no block was created for this position first.
-            _statelist[_datalist.Count - 1] = NextBlockState.Ended;
+            lock (_sync)
+            {
+                _datalist.Add(data);
+                // Throws if no block was created for this position first.
+                _statelist[_datalist.Count - 1] = NextBlockState.Ended;
+            }
         }
 
         /// <summary>
@@ -50,6 +57,7 @@ namespace BICoreModels.Interfaces
         {
             T value = default(T);
 
+            lock (_sync)
             if (_datalist.Count > 0)
             {
                 if (_read + 1 < _datalist.Count)
@@ -75,6 +83,7 @@ namespace BICoreModels.Interfaces
             {
                 var value = NextBlockState.Ended;
 
+                lock (_sync)
                 try
                 {
                     if (!LoadEnded)
