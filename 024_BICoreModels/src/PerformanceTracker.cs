@@ -45,9 +45,8 @@ namespace BICoreModels
             // parent, and that link is never changed by later calls.
             Tracker parentTracker = callStack.Count == 0 ? null : callStack.Peek();  // The Parent of this tracker because it is a child of the last tracker that was called
 
-            // Only a newly created tracker is pushed; starting an existing name again does not
-            // push, yet its Stop still pops, so repeated Start and Stop pairs can pop a parent off
-            // the stack.
+            // Every Start pushes its tracker so that the matching Stop pops it; only a newly
+            // created tracker is linked to a parent.
             if (!dictionary.ContainsKey(reference))
             {
                 tracker = new Tracker(reference, parentTracker);
@@ -65,6 +64,7 @@ namespace BICoreModels
             else
             {
                 tracker = dictionary[reference];
+                callStack.Push(tracker);
             }
             
             // StartTimer ignores a running timer, so a second Start before Stop keeps the first
@@ -80,7 +80,8 @@ namespace BICoreModels
         public static void Restart(string reference)
         {
             Tracker tracker;
-            // Same parent rule as Start: the parent is fixed only when the name is first created.
+            // Same parent and push rule as Start: the parent is fixed only when the name is first
+            // created, and every call pushes.
             Tracker parentTracker = callStack.Count == 0 ? null : callStack.Peek();  // The Parent of this tracker because it is a child of the last tracker that was called
 
             if (!dictionary.ContainsKey(reference))
@@ -98,6 +99,7 @@ namespace BICoreModels
             else
             {
                 tracker = dictionary[reference];
+                callStack.Push(tracker);
             }
 
             // Clears elapsed time and call count before starting, so the count becomes 1 after
