@@ -29,7 +29,8 @@ namespace BICoreModels.ViewModels
         public ColumnFormatViewModel() { }
 
         /// <summary>
-        /// A null entity leaves every field at its default, so a field without a format still gets
+        /// A null entity leaves every other field at its default and sets the category to the enum's
+        /// default member, so a field without a format still gets
         /// a non-null model.
         /// </summary>
         public ColumnFormatViewModel(FieldGlobalFormatEntity format) 
@@ -44,6 +45,10 @@ namespace BICoreModels.ViewModels
                 Leadingzero = format.LeadingZero;
                 IsCentury = format.IsCentury;
             } 
+            else
+            {
+                FormatCategoryType = default(GlobalFormatCategoryType).ToString();
+            }
         }
 
         /// <summary>
