@@ -23,6 +23,7 @@ namespace ChromiumBrowser
         internal static String _dataEntryCellFormulaToEvaluate;
         private static String _filesPath;
         private static bool _isSage;
+        private static bool _isRunning;
         public static bool isOpened { 
             get {
                 // True only once the Chromium control has finished creating its browser, so a
@@ -68,8 +69,9 @@ namespace ChromiumBrowser
                 _cBrowser._chromiumBrowser.Load(_url);
                 _cBrowser.BringToFront();
             }
-            else { 
+            else if (!_isRunning) { 
                 // ShowDialog blocks, so the form gets its own thread to keep the caller free.
+                _isRunning = true;
                 new Thread(Run).Start();
             }
         }
@@ -101,11 +103,13 @@ namespace ChromiumBrowser
         static void Run()
         {
             _cBrowser = new CBrowser(_url);
-            // Returns only when the window closes; the binding is then removed and the static
-            // cleared so isOpened reports false.
+            // Returns only when the window closes; the binding is then removed, the form disposed
+            // and the static cleared so isOpened reports false.
             _cBrowser.ShowDialog();
             _cBrowser._chromiumBrowser.JavascriptObjectRepository.UnRegister("chromiumBrowser");
+            _cBrowser.Dispose();
             _cBrowser = null;
+            _isRunning = false;
         }
 
         public static void showDevTools() {
@@ -154,13 +158,14 @@ namespace ChromiumBrowser
         }
 
         private void registerJavascriptEventListener(Object sender, EventArgs e){
-            // Runs on every frame load; removing before adding keeps one save listener, though a
-            // new function object per run may not match the old one.
-            String script = @"function refreshDataEntryExcel(){ chromiumBrowser.refreshDataEntryCell()}; document.removeEventListener(""saveDataEntrySuccessful"", refreshDataEntryExcel);";
+            // Runs on every frame load; the page flag keeps one save listener and one viewloaded
+            // handler per page, as a new function object per run would not match the old one.
+            String script = @"if (!window.chromiumBrowserListeners) { window.chromiumBrowserListeners = true; ";
+            script += @"function refreshDataEntryExcel(){ chromiumBrowser.refreshDataEntryCell()}; ";
             script += "function hideGroupsAndFilters(){ chromiumBrowser.hideGroupsAndFilter()}; ";
             script += @"document.addEventListener(""saveDataEntrySuccessful"", refreshDataEntryExcel);";
             // Relies on jQuery being present in the page.
-            script += @"$(document).on(""viewloaded"", hideGroupsAndFilters);";
+            script += @"$(document).on(""viewloaded"", hideGroupsAndFilters); }";
             _chromiumBrowser.ExecuteScriptAsync(script);
         }
 
@@ -262,15 +267,15 @@ namespace ChromiumBrowser
         {
             if (type == KeyType.KeyUp)
             {
-                // Windows key code 83 is S; matching modifiers exactly means Ctrl+Shift+S does not
-                // save.
-                if (windowsKeyCode == 83 && modifiers == CefEventFlags.ControlDown)//S
+                // Windows key code 83 is S; Ctrl, Shift and Alt must match exactly, so Ctrl+Shift+S
+                // does not save, while lock flags are ignored.
+                if (windowsKeyCode == 83 && (modifiers & (CefEventFlags.ControlDown | CefEventFlags.ShiftDown | CefEventFlags.AltDown)) == CefEventFlags.ControlDown)//S
                 {
                     CBrowser.saveDataEntry();
                 }
 
                 // Windows key code 68 is D; Ctrl+D opens developer tools.
-                if (windowsKeyCode == 68 && modifiers == CefEventFlags.ControlDown)//D
+                if (windowsKeyCode == 68 && (modifiers & (CefEventFlags.ControlDown | CefEventFlags.ShiftDown | CefEventFlags.AltDown)) == CefEventFlags.ControlDown)//D
                 {
                     CBrowser.showDevTools();
                 }
