@@ -102,13 +102,13 @@ public class Report : Entity<string>, IAggregateRoot
         }
         // Title translations get fresh GUIDs. Every occurrence of the old key in the text is
         // replaced, e.g. "R1 total" becomes "R2 total" when copying R1 to R2. A null Description
-        // throws here, unlike in ReportItem.
+        // stays null, as in ReportItem.
         foreach (MultilangResourceEntity item3 in reportTitle.OrEmptyIfNull())
         {
             MultilangResourceEntity item4 = new MultilangResourceEntity
             {
                 ID = Guid.NewGuid().ToString(),
-                Description = item3.Description.Replace(oldReportId, ID),
+                Description = item3.Description?.Replace(oldReportId, ID),
                 LanguageId = item3.LanguageId,
                 ProcessId = id,
                 RefId = id,
