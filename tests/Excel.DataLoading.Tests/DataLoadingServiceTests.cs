@@ -1,5 +1,7 @@
 using System.Collections.Generic;
 using System.Data;
+using System.Globalization;
+using System.Threading;
 using BICoreModels;
 using BICoreModels.BusinessEntities;
 using Cyrino.Info;
@@ -76,6 +78,24 @@ namespace Excel.DataLoading.Tests
             var ex = Assert.Throws<DataLoadingException>(() => Query("Sales.Qty", "abc"));
 
             Assert.Equal("#Parameter!", ex.ExcelMessage);
+        }
+
+        [Fact]
+        public void DateTimeValueIsWrittenWithGregorianYearUnderThaiCulture()
+        {
+            var previous = Thread.CurrentThread.CurrentCulture;
+            Thread.CurrentThread.CurrentCulture = new CultureInfo("th-TH");
+            try
+            {
+                var value = "5/3/2567 13:50:05";
+                DataLoadingService.ValidateParameterType(ref value, new ColumnInfo { ColumnSource = "Sales", ColumnName = "Stamp", DrataliaDataType = DrataliaDataTypes.DATETIME });
+
+                Assert.Equal("2024-03-05T13:50:05.000", value);
+            }
+            finally
+            {
+                Thread.CurrentThread.CurrentCulture = previous;
+            }
         }
     }
 }
