@@ -125,7 +125,7 @@ namespace BICoreModels.BusinessEntities
 
         public override bool Equals(object obj)
         {
-            if (GetType() != obj.GetType()) return false;
+            if (obj == null || GetType() != obj.GetType()) return false;
 
             var other = (SpecificValueJoinEntity)obj;
 
