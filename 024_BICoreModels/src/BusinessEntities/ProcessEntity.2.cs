@@ -1285,13 +1285,19 @@ namespace BICoreModels.BusinessEntities
 		/// <param name="orderedJoins">The ordered joins.</param>
 		/// <param name="fromTableName">Name of the start table.</param>
 		/// <param name="fromTableAlias">The start table alias.</param>
+		/// <param name="visitedTables">The tables already walked, by name and alias.</param>
 		/// <exception cref="ArgumentNullException">
 		/// orderedJoins
 		/// </exception>
-		public void GetJoinsReordered(List<IProcessJoin> orderedJoins, string fromTableName, string fromTableAlias)
+		public void GetJoinsReordered(List<IProcessJoin> orderedJoins, string fromTableName, string fromTableAlias, HashSet<string> visitedTables = null)
 		{
 			if (orderedJoins == null)
 				throw new ArgumentNullException("orderedJoins");
+
+			// A table reached again through joins that link back is not walked a second time.
+			visitedTables = visitedTables ?? new HashSet<string>();
+			if (!visitedTables.Add(fromTableName + " " + fromTableAlias))
+				return;
 
 			// Joins are picked up by exact match on both FromTableName and FromTableAlias, so a
 			// join whose from side names neither the fact table nor any reached join table is
@@ -1319,7 +1325,7 @@ namespace BICoreModels.BusinessEntities
 			// tables.
 			foreach (IProcessJoin join in currentJoins)
 			{
-				this.GetJoinsReordered(orderedJoins, join.JoinTableName, join.JoinTableAlias);
+				this.GetJoinsReordered(orderedJoins, join.JoinTableName, join.JoinTableAlias, visitedTables);
 			}
 		}
 
