@@ -71,16 +71,16 @@ namespace ORMModels.DomainModels
 
         public override bool Equals(object obj)
         {
-            // Equality compares the concatenation Field+Operator+Value, so ("ab","c","d") equals
-            // ("a","bc","d").
+            // Equality compares Field, Operator and Value each on its own, so ("ab","c","d") does
+            // not equal ("a","bc","d").
             return obj != null && obj is GlobalRestriction && this == (GlobalRestriction)obj;
         }
 
         public override int GetHashCode()
         {
-            // Built from the same concatenation as ==, so equal objects share a hash code. That
-            // lets HashSet remove duplicates.
-            return (Field + Operator + Value).GetHashCode();
+            // Built from the same parts as ==, with a separator, so equal objects share a hash
+            // code. That lets HashSet remove duplicates.
+            return (Field + " " + Operator + " " + Value).GetHashCode();
         }
 
         public static bool operator ==(GlobalRestriction obj1, GlobalRestriction obj2)
@@ -95,7 +95,9 @@ namespace ORMModels.DomainModels
             {
                 return false;
             }
-            if ((obj1.Field + obj1.Operator + obj1.Value).Equals((obj2.Field + obj2.Operator + obj2.Value)))
+            if ((obj1.Field + string.Empty).Equals(obj2.Field + string.Empty)
+                && (obj1.Operator + string.Empty).Equals(obj2.Operator + string.Empty)
+                && (obj1.Value + string.Empty).Equals(obj2.Value + string.Empty))
             {
                 return true;
             }
