@@ -483,8 +483,8 @@ Partial Public Class Functions
                     Dim SQLwhere As New StringBuilder
                     Dim flagFirst As Boolean = False
                     ' Normalizes operator spacing. For example, "Region='N'" and "Region ='N'"
-                    ' both become "Region = 'N'".
-                    sqlRestrictions = sqlRestrictions.Replace(" =", "=").Replace("= ", "=").Replace("=", " = ")
+                    ' both become "Region = 'N'", and "Amount>=0" becomes "Amount >= 0".
+                    sqlRestrictions = RegularExpressions.Regex.Replace(sqlRestrictions, " ?([<>!]?=) ?", " $1 ")
                     sqlRestrictions = sqlRestrictions.Replace(" <>", "<>").Replace("<> ", "<>").Replace("<>", " <> ")
                     sqlRestrictions = sqlRestrictions.Replace("In(", "In (")
 
