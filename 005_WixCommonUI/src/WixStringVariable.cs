@@ -25,7 +25,7 @@ namespace Wix.Common.UI
 
         /// <summary>
         /// A Set before any Get compares with null, so setting null first writes nothing; the value
-        /// is written as a secret.
+        /// is written formatted, so the engine expands [Variable] references in it.
         /// </summary>
         public bool Set(string value)
         {
