@@ -1,15 +1,15 @@
 Imports System.Text
 Imports Cyrino.Basics
-Imports cyrino.Basics.Resources
+Imports Cyrino.Basics.Resources
 Imports Dratalia.ResourcesManager
 Imports Dratalia.DBProviders.Abstractions
 Imports Cyrino.BusinessLogic
-Imports CyriNo.Info
-Imports CyriNo.Excel.Service
+Imports Cyrino.Info
+Imports Cyrino.Excel.Service
 Imports BICoreModels.Helper
 Imports Dratalia.ServiceManager
 Imports Microsoft.Extensions.Configuration
-Imports CyriNo.Info.Helper
+Imports Cyrino.Info.Helper
 Imports LoginWPF
 
 Imports System.Data.SqlClient
@@ -238,7 +238,7 @@ Partial Public Class Functions
         Dim currentSliceViewModel As ORMModels.ViewModels.SliceViewModel = Nothing
 
         Dim psb As New StringBuilder
-        psb.AppendLine(CyriNo.Basics.Constants.XmlIso8859)
+        psb.AppendLine(Cyrino.Basics.Constants.XmlIso8859)
 
         psb.AppendLine("<dimensions>")
         ' An unauthenticated caller gets an empty <dimensions> document and no message. An invalid
