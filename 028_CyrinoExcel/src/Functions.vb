@@ -429,9 +429,9 @@ Partial Public Class Functions
             GartaZosConfiguration.CentralPointPath = centralPoint.Path
 
             _proxy = New Service.QryService
-            Dim error99 = String.Empty
+            Dim loginErrorMessage = String.Empty
 
-            If _proxy.InitializeLogin(token, user.ID, error99) Then
+            If _proxy.InitializeLogin(token, user.ID, loginErrorMessage) Then
                 _connectionFailed = False
                 _initialized = True
                 ' A token refused before this one raised RequireInit; this session is new, so the
@@ -455,7 +455,7 @@ Partial Public Class Functions
             Else
                 _connectionFailed = True
                 _initialized = False
-                _logger.LogError("AuthenticateWithToken - Failed to initiate login. {ErrorMessage}", error99)
+                _logger.LogError("AuthenticateWithToken - Failed to initiate login. {ErrorMessage}", loginErrorMessage)
                 Return False
             End If
         End If
