@@ -150,23 +150,24 @@ Public Class ProcessInfo
         End Function
 
         ''' <summary>
-        ''' Returns when results cached at cacheDate expire. Minute is relative to cacheDate. The
-        ''' other intervals build slots from Now. Month and Year read only Now and the schedule,
-        ''' never cacheDate.
+        ''' Returns when results cached at cacheDate expire. Minute is relative to cacheDate. Day
+        ''' builds its slot from the date of cacheDate. Week, Month and Year build slots from Now,
+        ''' and Month and Year move to the following slot when cacheDate is not before it.
         ''' </summary>
         Public Function ExpirationDate(ByVal cacheDate As Date) As Date
             Select Case _interval
                 Case CacheIntervalType.Minute
                     Return cacheDate.AddMinutes(_minutes)
                 Case CacheIntervalType.Day
-                    ' Today's slot at _time. A cache made before it expires today, otherwise at
-                    ' the same time tomorrow. Example: with _time 06:30, a cache made at 05:00
-                    ' expires today at 06:30, and one made at 07:00 expires tomorrow at 06:30.
-                    Dim todayTime As New Date(Now.Year, Now.Month, Now.Day, _time.Hour, _time.Minute, 0)
+                    ' The slot at _time on the cache's day. A cache made before it expires that
+                    ' day, otherwise at the same time the next day. Example: with _time 06:30, a
+                    ' cache made at 05:00 expires that day at 06:30, and one made at 07:00
+                    ' expires the next day at 06:30.
+                    Dim todayTime As New Date(cacheDate.Year, cacheDate.Month, cacheDate.Day, _time.Hour, _time.Minute, 0)
                     If cacheDate < todayTime Then
                         Return todayTime
                     Else
-                        Return todayTime.AddDays(1) 'tomorr.
+                        Return todayTime.AddDays(1) 'next day
                     End If
                 Case CacheIntervalType.Week
                     ' Slots are tried for last week, then this week, then next week. Within each
@@ -208,6 +209,14 @@ Public Class ProcessInfo
                     Else  '...the _weekInMonth _dayInWeek of each month
                         dayTime = New Date(Now.Year, Now.Month, GetDay(Now.Year, Now.Month, _weekInMonth, _dayInWeek), _time.Hour, _time.Minute, 0)
                     End If
+                    If cacheDate >= dayTime Then
+                        Dim nextMonth As Date = Now.AddMonths(1)
+                        If _dayInMonth > 0 Then
+                            dayTime = New Date(nextMonth.Year, nextMonth.Month, Math.Min(_dayInMonth, Date.DaysInMonth(nextMonth.Year, nextMonth.Month)), _time.Hour, _time.Minute, 0)
+                        Else
+                            dayTime = New Date(nextMonth.Year, nextMonth.Month, GetDay(nextMonth.Year, nextMonth.Month, _weekInMonth, _dayInWeek), _time.Hour, _time.Minute, 0)
+                        End If
+                    End If
 
                     Return dayTime
                 Case CacheIntervalType.Year
@@ -222,6 +231,14 @@ Public Class ProcessInfo
                         End If
                     Else
                         dayTime = New Date(Now.Year, _date.Month, _date.Day, _time.Hour, _time.Minute, 0)
+                    End If
+                    If cacheDate >= dayTime Then
+                        Dim nextYear As Integer = Now.Year + 1
+                        If _date.Month = 2 And _date.Day = 29 And Not DateTime.IsLeapYear(nextYear) Then
+                            dayTime = New Date(nextYear, 2, 28, _time.Hour, _time.Minute, 0)
+                        Else
+                            dayTime = New Date(nextYear, _date.Month, _date.Day, _time.Hour, _time.Minute, 0)
+                        End If
                     End If
                     Return dayTime
             End Select
