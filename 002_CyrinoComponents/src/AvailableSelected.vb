@@ -174,6 +174,7 @@ Public Class AvailableSelected
             'member variable in the selected list which have thier index possibly changed but can never change
             'in content they would have been added or removed. (But we prefer them at the start of the list!)
 
+            _ItemsPossiblyReordered.Clear()
             For i As Integer = 0 To lstSelected.Items.Count - 1
                 _ItemsPossiblyReordered.Add(lstSelected.Items(i))
             Next
