@@ -33,7 +33,7 @@ Public Class TextBox
 
             ' Validation assumes a provider exists whenever RequiredField is True.
             If Value Then
-                moErrorProvider = New System.Windows.Forms.ErrorProvider
+                If moErrorProvider Is Nothing Then moErrorProvider = New System.Windows.Forms.ErrorProvider
             Else
                 If Not moErrorProvider Is Nothing Then
                     ' Clear the icon first so turning the requirement off removes any shown error.
@@ -56,6 +56,7 @@ Public Class TextBox
                 moErrorProvider.SetError(Me, RequiredFieldText)
             End If
         End If
+        MyBase.OnValidated(e)
     End Sub
 
     Public ReadOnly Property IsValid() As Boolean
