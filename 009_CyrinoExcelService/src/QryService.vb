@@ -122,7 +122,11 @@ Public Class QryService
                             ' as the other error codes placed in the cell.
                             Return "#Error!" & ex.Message
                         End Try
+                    Else
+                        Return "#Process!"
                     End If
+                Else
+                    Return "#Environment!"
                 End If
             Else
                 _logger.LogError("Error in Query: invalid login token")
@@ -327,11 +331,10 @@ Public Class QryService
 
             If Not String.IsNullOrEmpty(Trim(dimensionsValue)) Then
 
-                ' Splitting on "!@!".ToCharArray treats '!' and '@' each as a separator, not the
-                ' three-character sequence, so "A!@!B" gives {"A","B"}, and any '!' or '@' inside
-                ' a value also splits it. RemoveEmptyEntries then drops the empty pieces between
-                ' separators, which can change the count checked below.
-                dimsValuesAsArray = dimensionsValue.Split("!@!".ToCharArray, StringSplitOptions.RemoveEmptyEntries)
+                ' Values are separated by the three-character sequence "!@!", so "A!@!B" gives
+                ' {"A","B"}, and empty values are kept so each stays paired with its dimension by
+                ' position for the count checked below.
+                dimsValuesAsArray = dimensionsValue.Split(New String() {"!@!"}, StringSplitOptions.None)
 
 
                 If dimsAsArray.Count <> dimsValuesAsArray.Count Then
@@ -358,8 +361,7 @@ Public Class QryService
                     dimensionsValue = String.Empty
                 Else
                     dimensionList = dimensionList.Substring(0, dimensionList.LastIndexOf(","c))
-                    ' This cut looks for the whole "!@!" sequence, unlike the per-character split
-                    ' above, so it removes exactly the trailing reporting-tree node value.
+                    ' This cut removes exactly the trailing reporting-tree node value.
                     dimensionsValue = dimensionsValue.Substring(0, dimensionsValue.LastIndexOf("!@!"))
                 End If
 
@@ -370,10 +372,10 @@ Public Class QryService
                     reportingTreeNodeWhere = GetReportingTreeNodeWhereClause(reportingTreeNode, catInfo, envInfo)
                 End If
 
-                ' When the marker was the only dimension, both strings are now empty, so these
-                ' splits give empty arrays, not Nothing. The dictionary built later is then empty.
+                ' When the marker was the only dimension, both strings are now empty, so the
+                ' dimension split gives an empty array, not Nothing. The dictionary built later is then empty.
                 dimsAsArray = dimensionList.Split(",".ToCharArray, StringSplitOptions.RemoveEmptyEntries)
-                dimsValuesAsArray = dimensionsValue.Split("!@!".ToCharArray, StringSplitOptions.RemoveEmptyEntries)
+                dimsValuesAsArray = dimensionsValue.Split(New String() {"!@!"}, StringSplitOptions.None)
             End If
 
             'Handle Security to Field
@@ -612,8 +614,8 @@ Public Class QryService
                         Else
                             reportingTreeNodeWhere = reportingTreeNodeWhere & " and " & DataHelper.FormatFieldWithBrackets(oCol, ds, False) & operat & value
                         End If
+                        isFirstFilter = False
                     End If
-                    isFirstFilter = False
                 Next
                 reportingTreeNodeWhere &= ")"
                 isFirstGroup = False
