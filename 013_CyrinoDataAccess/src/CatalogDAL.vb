@@ -120,7 +120,7 @@ Public Class CatalogDAL : Inherits BaseDAL
                     processNickName = processNickName.Replace("<", "&lt;")
                     processNickName = processNickName.Replace(">", "&gt;")
                     processNickName = processNickName.Replace("'", "&apos;")
-                    processNickName = processNickName.Replace("\""", "&quot;")
+                    processNickName = processNickName.Replace("""", "&quot;")
 
                     catalogs.AppendLine("<catalog><catNickname>" & processNickName & "</catNickname><catProcess>" & process.ProcessID & "</catProcess></catalog>")
                 End If
@@ -287,6 +287,6 @@ Public Class CatalogDAL : Inherits BaseDAL
     Private Function IsSageIntacctRealTimeStoredProcedureModel(catInfo As CatalogInfo) As Boolean
         Dim isSageIntacctModel = catInfo?.DataSourceType = DataSourceType.SAGE_INTACCT
         Dim hasStoredProcedure = catInfo?.CatalogProcess?.ProcessSQLFrom?.Contains("AccountBalanceByDimensions")
-        Return isSageIntacctModel AndAlso hasStoredProcedure
+        Return If(isSageIntacctModel AndAlso hasStoredProcedure, False)
     End Function
 End Class
