@@ -214,7 +214,7 @@ Public Class CentralPointDAL : Inherits BaseDAL
                           "REFRESH_FORMULAS", "EXCEL_ADDIN_PIVOT_TABLE_REFRESH", "EXCEL_ADDIN_DATA_EXTRACTION_REFRESH", "EXCEL_ADDIN_STATIC_COPY", "EXCEL_ADDIN_CHANGE_PASSWORD", "REPORTING_TREE_SELECTOR", "REPORTING_TREE_NODE_SELECTOR", "REPORTING_TREE_DUPLICATOR"}
 
         Dim request = securityClient.GetGlobalPermissions()
-        Dim permList As List(Of String) = request.Permissions.ToList()
+        Dim permList As List(Of String) = If(request.Permissions Is Nothing, Nothing, request.Permissions.ToList())
         eventEntity = request.EventEntity
         If request.GetGlobalPermissionsResult AndAlso Not permList Is Nothing Then
             ' Intersect also drops duplicate names, so each granted permission appears once.
