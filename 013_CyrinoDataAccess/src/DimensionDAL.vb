@@ -52,8 +52,13 @@ Public Class DimensionDAL
         If pbIncludeDimensionParentInfo Then
             ' The key joins the parent ID and the cube ID, so parent 12 in cube SALES gives
             ' "12|SALES".
-            If _dimensionParentCache.ContainsKey(loRet.DimensionParentID & "|" & loRet.CubeID) Then
-                loRet.DimensionParentInfo = _dimensionParentCache(loRet.DimensionParentID & "|" & loRet.CubeID)
+            Dim lbParentFound As Boolean
+            Dim loCachedParent As DimensionInfo = Nothing
+            SyncLock _dimensionParentCache
+                lbParentFound = _dimensionParentCache.TryGetValue(loRet.DimensionParentID & "|" & loRet.CubeID, loCachedParent)
+            End SyncLock
+            If lbParentFound Then
+                loRet.DimensionParentInfo = loCachedParent
             Else
                 ' The parent is loaded with its own parent and global parent, so this climbs
                 ' the parent chain and caches each level. A missing parent is cached as
@@ -62,7 +67,9 @@ Public Class DimensionDAL
                 Try
                     ' Add throws if the key already exists. The error is ignored and the value
                     ' just fetched stays on this object.
-                    _dimensionParentCache.Add(loRet.DimensionParentID & "|" & loRet.CubeID, loRet.DimensionParentInfo)
+                    SyncLock _dimensionParentCache
+                        _dimensionParentCache.Add(loRet.DimensionParentID & "|" & loRet.CubeID, loRet.DimensionParentInfo)
+                    End SyncLock
                 Catch ex As Exception
 
                 End Try
@@ -70,13 +77,20 @@ Public Class DimensionDAL
         End If
 
         If pbIncludeGlobalDimensionParentInfo Then
-            If _globalDimensionParentCache.ContainsKey(loRet.GlobalDimensionParentID) Then
-                loRet.GlobalDimensionParentInfo = _globalDimensionParentCache(loRet.GlobalDimensionParentID)
+            Dim lbGlobalFound As Boolean
+            Dim loCachedGlobal As GlobalDimensionInfo = Nothing
+            SyncLock _globalDimensionParentCache
+                lbGlobalFound = _globalDimensionParentCache.TryGetValue(loRet.GlobalDimensionParentID, loCachedGlobal)
+            End SyncLock
+            If lbGlobalFound Then
+                loRet.GlobalDimensionParentInfo = loCachedGlobal
             Else
                 Dim globalDimensionDAL As New GlobalDimensionDAL(_serviceManager)
                 loRet.GlobalDimensionParentInfo = globalDimensionDAL.GetSingleObject(loRet.GlobalDimensionParentID, loginToken)
                 Try
-                    _globalDimensionParentCache.Add(loRet.GlobalDimensionParentID, loRet.GlobalDimensionParentInfo)
+                    SyncLock _globalDimensionParentCache
+                        _globalDimensionParentCache.Add(loRet.GlobalDimensionParentID, loRet.GlobalDimensionParentInfo)
+                    End SyncLock
                 Catch ex As Exception
 
                 End Try
@@ -84,14 +98,21 @@ Public Class DimensionDAL
         End If
 
         If pbIncludeCube Then
-            If _cubeCache.ContainsKey(loRet.CubeID) Then
-                loRet.Cube = _cubeCache(loRet.CubeID)
+            Dim lbCubeFound As Boolean
+            Dim loCachedCube As CubeInfo = Nothing
+            SyncLock _cubeCache
+                lbCubeFound = _cubeCache.TryGetValue(loRet.CubeID, loCachedCube)
+            End SyncLock
+            If lbCubeFound Then
+                loRet.Cube = loCachedCube
             Else
                 Dim cubeDAL As New CubeDAL(_serviceManager)
                 ' The cube comes without its dimension list.
                 loRet.Cube = cubeDAL.GetSingleObject(loRet.CubeID, loginToken)
                 Try
-                    _cubeCache.Add(loRet.CubeID, loRet.Cube)
+                    SyncLock _cubeCache
+                        _cubeCache.Add(loRet.CubeID, loRet.Cube)
+                    End SyncLock
                 Catch ex As Exception
 
                 End Try
