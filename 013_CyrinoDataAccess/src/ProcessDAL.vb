@@ -64,10 +64,10 @@ Public Class ProcessDAL
                 Dim processResponse = processClient.GetProcess(String.Empty, processId, False)
                 processEntity = processResponse.Process
                 Me.EventEntity = processResponse.EventEntity
+                _processCache.Add(processId, processEntity)
             Catch ex As Exception
                 MsgBox(ex.Message)
             End Try
-            _processCache.Add(processId, processEntity)
         End If
 
         Try
@@ -91,12 +91,12 @@ Public Class ProcessDAL
                 Dim processResponse = processClient.GetProcess(environmentKey, processId, False)
                 processEntity = processResponse.Process
                 Me.EventEntity = processResponse.EventEntity
+                If environmentKey = String.Empty Then
+                    _processCache.Add(processId, processEntity)
+                End If
             Catch ex As Exception
                 MsgBox(ex.Message)
             End Try
-            If environmentKey = String.Empty Then
-                _processCache.Add(processId, processEntity)
-            End If
         End If
 
         Try
@@ -332,6 +332,7 @@ Public Class ProcessDAL
     End Function
 
     Public Function ResolveStoredProcedureGlobalVariables(envId As String, storedProcedure As StoredProcedureInfo) As Boolean
+        Dim allResolved As Boolean = True
 
 
         For Each param In storedProcedure.Parameters
@@ -347,6 +348,8 @@ Public Class ProcessDAL
                 If response.GetVariableValueResult Then
                     ' When the lookup fails, the "@@" name is left as the default value.
                     param.DefaultValue = response.VariableValue
+                Else
+                    allResolved = False
                 End If
 
                 ' Do the same for second default value if it exists
@@ -360,6 +363,8 @@ Public Class ProcessDAL
                     'variable found
                     If response.GetVariableValueResult Then
                         param.SecondDefaultValue = response.VariableValue
+                    Else
+                        allResolved = False
                     End If
                 End If
 
@@ -367,7 +372,7 @@ Public Class ProcessDAL
 
         Next
 
-
+        Return allResolved
     End Function
     ''' <summary>
     ''' The parameter page values are stored as ProcessParameterViewModel resources. The type
@@ -390,6 +395,7 @@ Public Class ProcessDAL
     ''' first default value only.
     ''' </summary>
     Public Function ResolveParametersPageGlobalVariables(envId As String, parametersPage As ParametersPageInfo) As Boolean
+        Dim allResolved As Boolean = True
 
 
         For Each param In parametersPage.Parameters
@@ -402,13 +408,15 @@ Public Class ProcessDAL
                 ' If variable found, replace it
                 If response.GetVariableValueResult Then
                     param.DefaultValue = response.VariableValue
+                Else
+                    allResolved = False
                 End If
 
             End If
 
         Next
 
-
+        Return allResolved
     End Function
     ''' <summary>
     ''' Returns Nothing when the process has no stored procedure. The service operator enum is
@@ -559,9 +567,11 @@ Public Class ProcessDAL
                 Me.EventEntity = processResponse.EventEntity
                 ' The lookup by nickname only supplies the ProcessId. The process is then
                 ' fetched again by that ID.
-                Dim promptProcessResp = processClient.GetProcess(environmentKey, promptProcess.ProcessId, False)
-                promptProcess = promptProcessResp.Process
-                Me.EventEntity = promptProcessResp.EventEntity
+                If promptProcess IsNot Nothing Then
+                    Dim promptProcessResp = processClient.GetProcess(environmentKey, promptProcess.ProcessId, False)
+                    promptProcess = promptProcessResp.Process
+                    Me.EventEntity = promptProcessResp.EventEntity
+                End If
                 If environmentKey = String.Empty Then
                     _processCache.Add(promptNickname, promptProcess)
                 End If
