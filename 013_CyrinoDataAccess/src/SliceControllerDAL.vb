@@ -53,27 +53,31 @@ Public Class SliceControllerDAL
     Private Function FillObjectInfo(values As List(Of Object), IncludeCube As Boolean, IncludeParentSlice As Boolean, loginToken As String) As SliceControllerInfo
         Dim o As SliceControllerInfo = Me.FillObjectInfo(values)
         If IncludeCube Then
-            If _cubeCache.ContainsKey(o.CubeID) Then
-                o.Cube = _cubeCache(o.CubeID)
-            Else
-                Dim cubeDAL As CubeDAL = New CubeDAL(_serviceManager)
-                o.Cube = cubeDAL.GetSingleObject(o.CubeID, loginToken)
-                ' The result is cached even when it is Nothing, so a cube that was missing stays
-                ' missing for later slices.
-                _cubeCache.Add(o.CubeID, o.Cube)
-            End If
+            SyncLock _cubeCache
+                If _cubeCache.ContainsKey(o.CubeID) Then
+                    o.Cube = _cubeCache(o.CubeID)
+                Else
+                    Dim cubeDAL As CubeDAL = New CubeDAL(_serviceManager)
+                    o.Cube = cubeDAL.GetSingleObject(o.CubeID, loginToken)
+                    ' The result is cached even when it is Nothing, so a cube that was missing stays
+                    ' missing for later slices.
+                    _cubeCache.Add(o.CubeID, o.Cube)
+                End If
+            End SyncLock
         End If
 
         If IncludeParentSlice Then
-            If _parentSliceCache.ContainsKey(o.ParentSLICEID & "|" & o.CubeID) Then
-                o.ParentSlice = _parentSliceCache(o.ParentSLICEID & "|" & o.CubeID)
-            Else
-                Dim sliceDAL As SliceControllerDAL = New SliceControllerDAL(_serviceManager)
-                ' The parent is loaded with its cube but without its own parent. The lookup
-                ' therefore stops at one level and never walks the whole chain.
-                o.ParentSlice = sliceDAL.GetSingleObject(o.ParentSLICEID, o.CubeID, loginToken, True, False)
-                _parentSliceCache.Add(o.ParentSLICEID & "|" & o.CubeID, o.ParentSlice)
-            End If
+            SyncLock _parentSliceCache
+                If _parentSliceCache.ContainsKey(o.ParentSLICEID & "|" & o.CubeID) Then
+                    o.ParentSlice = _parentSliceCache(o.ParentSLICEID & "|" & o.CubeID)
+                Else
+                    Dim sliceDAL As SliceControllerDAL = New SliceControllerDAL(_serviceManager)
+                    ' The parent is loaded with its cube but without its own parent. The lookup
+                    ' therefore stops at one level and never walks the whole chain.
+                    o.ParentSlice = sliceDAL.GetSingleObject(o.ParentSLICEID, o.CubeID, loginToken, True, False)
+                    _parentSliceCache.Add(o.ParentSLICEID & "|" & o.CubeID, o.ParentSlice)
+                End If
+            End SyncLock
         End If
 
         Return o
