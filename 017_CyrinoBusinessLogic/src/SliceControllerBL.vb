@@ -64,7 +64,7 @@ Imports Dratalia.Interfaces
                 For Each ls As String In lsSortArray
                     ' An entry pointing past the selected count is skipped, but it still uses up
                     ' the next selected dimension.
-                    If loTmpArray.Count > Convert.ToInt16(ls) - 1 Then
+                    If loTmpArray.Count > Convert.ToInt16(ls) - 1 AndAlso liArrayCount < loRetArray.Count Then
                         loTmpArray.Item(Convert.ToInt16(ls) - 1) = loRetArray.Item(liArrayCount)
                     End If
                     liArrayCount += 1
