@@ -32,15 +32,14 @@ Public Class Resources
   'Gets the displayed language
   Public Shared Function GetSelectedLanguage() As String
 
-    ' Loading first lets LoadResourceFiles reset an invalid preference in the registry before it
-    ' is read below.
+    ' Loading first lets LoadResourceFiles set the selected language before it is read below.
     If Not (mbResourcesLoaded) Then
       If Not (LoadResourceFiles) Then
         Return String.Empty
       End If
     End If
 
-    Dim lsLanguage As String = RegistrySettings.LanguagePreference
+    Dim lsLanguage As String = msSelectedLanguageAbbrev
     Dim larrLanguageList() As String
     Dim larrLanguageAbbrevList() As String
 
