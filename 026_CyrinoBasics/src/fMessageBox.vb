@@ -162,7 +162,7 @@ Friend Class fMessageBox
 
             msMessageCaption = Value
 
-            If Value.Length > 0 Then
+            If Not String.IsNullOrEmpty(Value) Then
                 Me.Text = Value
             Else
                 Me.Text = " "
