@@ -293,7 +293,7 @@ Partial Public Class Functions
                     ' The reference name selects a ref element whose cat and env attributes
                     ' give the catalog process ID and environment key. A matched element
                     ' missing either attribute throws on .Value.
-                    Dim referencesAsXmlAsXmlNode As XmlNode = referencesAsXmlAsXml.SelectSingleNode("//ref[@name='" & referenceName & "']")
+                    Dim referencesAsXmlAsXmlNode As XmlNode = referencesAsXmlAsXml.SelectSingleNode("//ref[@name=" & ToXPathLiteral(referenceName) & "]")
                     If referencesAsXmlAsXmlNode Is Nothing Then
                         catalogProcessId = String.Empty
                     Else
@@ -396,12 +396,11 @@ Partial Public Class Functions
     ''' </summary>
     Public Function DrataliaPromptConfiguration(referencesAsXml As String) As String
         If (Init(False, False)) Then
-            Dim oDimensionPrompt As DimensionPrompt
-
-            oDimensionPrompt = New DimensionPrompt(Me, referencesAsXml)
-            If oDimensionPrompt.ShowDialog() = Windows.Forms.DialogResult.OK Then
-                Return "<prompt><reference>" & oDimensionPrompt.ReferenceSelected & "</reference><column>" & oDimensionPrompt.DimensionSelected.ColumnName & "</column><columnlabel>" & oDimensionPrompt.DimensionSelected.ColumnDescriptiveName & "</columnlabel><lookIn>1</lookIn></prompt>"
-            End If
+            Using oDimensionPrompt As DimensionPrompt = New DimensionPrompt(Me, referencesAsXml)
+                If oDimensionPrompt.ShowDialog() = Windows.Forms.DialogResult.OK Then
+                    Return "<prompt><reference>" & System.Security.SecurityElement.Escape(oDimensionPrompt.ReferenceSelected) & "</reference><column>" & System.Security.SecurityElement.Escape(oDimensionPrompt.DimensionSelected.ColumnName) & "</column><columnlabel>" & System.Security.SecurityElement.Escape(oDimensionPrompt.DimensionSelected.ColumnDescriptiveName) & "</columnlabel><lookIn>1</lookIn></prompt>"
+                End If
+            End Using
         End If
 
         Return String.Empty
@@ -412,10 +411,11 @@ Partial Public Class Functions
     ''' </summary>
     Public Function DrataliaListInsertShift() As String
         If (Init(False, False)) Then
-            Dim insertForm As InsertShift = New InsertShift()
-            If insertForm.ShowDialog() = DialogResult.OK Then
-                Return insertForm.InsertShiftOption.ToString()
-            End If
+            Using insertForm As InsertShift = New InsertShift()
+                If insertForm.ShowDialog() = DialogResult.OK Then
+                    Return insertForm.InsertShiftOption.ToString()
+                End If
+            End Using
         End If
         Return String.Empty
     End Function
@@ -439,7 +439,9 @@ Partial Public Class Functions
             orientationAndInsertMethod = advancedSettingsForm.ListSettingOrientationAndInsertMethod
             ordering = advancedSettingsForm.ListSettingOrdering
             distinct = advancedSettingsForm.ListSettingDistinct
+            Return True
         End If
+        Return False
     End Function
 
     ''' <summary>
@@ -530,8 +532,10 @@ Partial Public Class Functions
                         Return String.Empty
                     End If
                 Catch ex As Exception
-                    ' Failures inside the dialog return an empty string silently, unlike the
-                    ' outer Catch, which shows the message.
+                    ' Failures inside the dialog are logged and shown, and return an empty
+                    ' string.
+                    _logger.LogError(ex, "Error in DrataliaPromptMulti")
+                    MessageBox.Show(ex.Message, My.Application.Info.ProductName)
                     Return String.Empty
                 Finally
                     ' The dialog is disposed on every path, including the early returns.
@@ -683,6 +687,12 @@ Partial Public Class Functions
             _logger.LogError(ex, "Error in IsFieldAvailableToUser: ")
         End Try
         Return "#Authorization!Field"
+    End Function
+
+    Private Shared Function ToXPathLiteral(value As String) As String
+        If Not value.Contains("'") Then Return "'" & value & "'"
+        If Not value.Contains("""") Then Return """" & value & """"
+        Return "concat('" & value.Replace("'", "',""'"",'") & "')"
     End Function
 
     ''' <summary>
