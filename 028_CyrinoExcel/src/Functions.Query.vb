@@ -520,7 +520,7 @@ Partial Public Class Functions
         envListXMl.AppendLine(Constants.XmlIso8859)
         envListXMl.AppendLine("<environments>")
         For Each envEntry As DictionaryEntry In envList
-            envListXMl.AppendLine("<environment id=""" & envEntry.Key.ToString & """>" & envEntry.Value.ToString & "</environment>")
+            envListXMl.AppendLine("<environment id=""" & envEntry.Key.ToString & """>" & System.Security.SecurityElement.Escape(envEntry.Value.ToString) & "</environment>")
         Next
         envListXMl.AppendLine("</environments>")
         Return envListXMl.ToString
