@@ -516,12 +516,13 @@ Partial Public Class Functions
                     pColNotLog = False
                 End If
                 Dim pColInfo As ColumnInfo = FindHelpers.FindColumnByName(catInfo.CatalogPublishedDimensionColumns, pStr.ToLower())
+                Dim pKey As String = If(pColInfo IsNot Nothing, pColInfo.ColumnFullName_SourceAndField, pStr)
                 ' Names without a matching value get "", which GetExcelFunctionParamType treats as
                 ' a single item. Values beyond the last name are ignored.
                 If dimensionsValueArray.Length > pIndex Then
-                    result.Add(pColInfo.ColumnFullName_SourceAndField.ToLower, New ExcelFormulaParamInfo(pColInfo.ColumnFullName_SourceAndField, dimensionsValueArray(pIndex), pColNotLog))
+                    result.Add(pKey.ToLower, New ExcelFormulaParamInfo(pKey, dimensionsValueArray(pIndex), pColNotLog))
                 Else
-                    result.Add(pColInfo.ColumnFullName_SourceAndField.ToLower, New ExcelFormulaParamInfo(pColInfo.ColumnFullName_SourceAndField, "", pColNotLog))
+                    result.Add(pKey.ToLower, New ExcelFormulaParamInfo(pKey, "", pColNotLog))
                 End If
                 pIndex += 1
             Next
@@ -544,7 +545,7 @@ Partial Public Class Functions
                 For Each pAppLinksInfo As AppLinksInfo In _appLinksList
                     sb.AppendLine("<link>" & _
                                             "<Id>" & pAppLinksInfo.Id & "</Id>" & _
-                                            "<Description>" & pAppLinksInfo.Description & "</Description>" & _
+                                            "<Description>" & System.Security.SecurityElement.Escape(pAppLinksInfo.Description) & "</Description>" & _
                                             "<AppLinkContent><![CDATA[" & pAppLinksInfo.AppLinkContent & "]]></AppLinkContent>" & _
                                             "<AppLinkFileType>" & pAppLinksInfo.AppLinkFileType & "</AppLinkFileType>" & _
                                             "<AppLinkParametersName>" & pAppLinksInfo.AppLinkParametersName & "</AppLinkParametersName>" & _
@@ -627,7 +628,7 @@ Partial Public Class Functions
         resultSB.AppendLine("<reportingtrees>")
         If (Not reportingTreeList Is Nothing) Then
             For Each itm As ReportingTreeInfo In reportingTreeList
-                resultSB.AppendLine("<reportingtree id=""" & itm.Id & """ description=""" & itm.Description & """></reportingtree>")
+                resultSB.AppendLine("<reportingtree id=""" & itm.Id & """ description=""" & System.Security.SecurityElement.Escape(itm.Description) & """></reportingtree>")
             Next
         End If
         resultSB.AppendLine("</reportingtrees>")
