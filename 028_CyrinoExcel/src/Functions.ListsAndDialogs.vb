@@ -123,7 +123,7 @@ Partial Public Class Functions
         If list IsNot Nothing Then
             For Each reportingTreeNode In list
                 ' A null ParentId is written as an empty attribute, which marks a root node.
-                sb.AppendLine("<reportingtreenode id=""" & reportingTreeNode.Id & """ description=""" & reportingTreeNode.Description & """ tabName=""" & reportingTreeNode.TabName & """ parentId=""" & If(reportingTreeNode.ParentId Is Nothing, "", reportingTreeNode.ParentId) & """></reportingtreenode>")
+                sb.AppendLine("<reportingtreenode id=""" & reportingTreeNode.Id & """ description=""" & System.Security.SecurityElement.Escape(reportingTreeNode.Description) & """ tabName=""" & System.Security.SecurityElement.Escape(reportingTreeNode.TabName) & """ parentId=""" & If(reportingTreeNode.ParentId Is Nothing, "", reportingTreeNode.ParentId) & """></reportingtreenode>")
             Next
         End If
         sb.AppendLine("</reportingtreenodes>")
@@ -322,15 +322,16 @@ Partial Public Class Functions
         If Init(False, False, False, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing) = False Then
             Return String.Empty
         End If
-        Dim SelectFromComplexFormula As New SelectFromComplexFormula(functionName, complexFormula)
-        SelectFromComplexFormula.ShowDialog()
-        If SelectFromComplexFormula.DialogResult = DialogResult.OK Then
-            ' The result wraps the chosen formula with its index, for example <formula
-            ' index="2">...</formula>. Cancel returns an empty string.
-            Return "<formula index=""" & SelectFromComplexFormula.SelectedFormulaIndex & """>" & SelectFromComplexFormula.SelectedFormula & "</formula>"
-        Else
-            Return String.Empty
-        End If
+        Using SelectFromComplexFormula As New SelectFromComplexFormula(functionName, complexFormula)
+            SelectFromComplexFormula.ShowDialog()
+            If SelectFromComplexFormula.DialogResult = DialogResult.OK Then
+                ' The result wraps the chosen formula with its index, for example <formula
+                ' index="2">...</formula>. Cancel returns an empty string.
+                Return "<formula index=""" & SelectFromComplexFormula.SelectedFormulaIndex & """>" & SelectFromComplexFormula.SelectedFormula & "</formula>"
+            Else
+                Return String.Empty
+            End If
+        End Using
     End Function
     Public Function ShowReferenceListing(ByVal referencesXML As String) As String
         If Init(False, False, False, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing) = False Then
@@ -428,7 +429,7 @@ Partial Public Class Functions
 
     Public Function GetIconToFile(ByVal psCode As String) As String
         Dim lsFilename As String = My.Computer.FileSystem.GetTempFileName         'Get a unique tempfile with a unique name...
-        System.IO.Path.ChangeExtension(lsFilename, ".ico")
+        lsFilename = System.IO.Path.ChangeExtension(lsFilename, ".ico")
         Resources.CreateIcon(psCode, lsFilename)
         Return lsFilename
     End Function
@@ -440,7 +441,9 @@ Partial Public Class Functions
             Dim icon = Cyrino.Basics.Resources.GetIcon(psIconID)
             ' The icon is drawn 16 by 16 at the top-left of the clipboard bitmap. Any exception,
             ' such as no bitmap on the clipboard, is swallowed.
-            Graphics.FromImage(bmp).DrawImage(icon.ToBitmap(), 0, 0, 16, 16)
+            Using g As Graphics = Graphics.FromImage(bmp), iconBmp As Bitmap = icon.ToBitmap()
+                g.DrawImage(iconBmp, 0, 0, 16, 16)
+            End Using
             Clipboard.Clear()
             Clipboard.SetData(DataFormats.Bitmap, bmp)
         Catch ex As Exception
