@@ -568,7 +568,8 @@ Partial Public Class Functions
             Dim drataliaSpecificRelease As Integer
             Dim isDrataliaNewer = False
 
-            If excelAddInBuildDigits.Length = 4 AndAlso
+            If excelAddInBuildDigits IsNot Nothing AndAlso
+                excelAddInBuildDigits.Length = 4 AndAlso
                 drataliaVersion.BuildDigits.Length = 4 AndAlso
                 Integer.TryParse(excelAddInBuildDigits(0), mainRelease) AndAlso
                 Integer.TryParse(excelAddInBuildDigits(2), specificRelease) AndAlso
