@@ -71,7 +71,7 @@ Friend Class ManualCacheReset
             Else
                 ' The localized "All" entry is the one LoadReferences appends last, with "-1" as
                 ' its catalog and environment keys.
-                If cboReference.SelectedValue.ToString = SharedResourceManager.GetString("STR_ALL", "*", "", "", "", "") Then
+                If cboReference.SelectedIndex = _refList.Count - 1 Then
                     msg = SharedResourceManager.GetString("MSG_RESET_ALL_CACHE_CONFIRMATION")
                 Else
                     msg = SharedResourceManager.GetString("MSG_RESET_CACHE_CONFIRMATION", "", "", cboReference.SelectedValue.ToString, "", "")
