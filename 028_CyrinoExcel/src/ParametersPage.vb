@@ -110,9 +110,11 @@ Public Class ParametersPage
 
         ' Values are copied back by index into the same ProcessInfo, so the caller sees the edits
         ' only after OK.
-        For i As Integer = 0 To _process.ProcessParametersPage.Parameters.Count - 1
-            _process.ProcessParametersPage.Parameters(i).DefaultValue = CStr(parametersGrid.Rows(i).Cells(1).Value)
-        Next
+        If _process.ProcessParametersPage IsNot Nothing Then
+            For i As Integer = 0 To _process.ProcessParametersPage.Parameters.Count - 1
+                _process.ProcessParametersPage.Parameters(i).DefaultValue = CStr(parametersGrid.Rows(i).Cells(1).Value)
+            Next
+        End If
 
         DialogResult = System.Windows.Forms.DialogResult.OK
     End Sub
