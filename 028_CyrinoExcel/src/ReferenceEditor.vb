@@ -322,7 +322,7 @@ Public Class ReferenceEditor
         Get
             Dim _xmlRef As StringBuilder = New StringBuilder
             _xmlRef.AppendLine("<refs>")
-            _xmlRef.AppendLine("<ref cat=""" & Me.CatalogProcessID & """ env=""" & Me.EnvironmentKey & """ dims=""" & Me.Dimensions & """ name=""" & Me.ReferenceName & """  >")
+            _xmlRef.AppendLine("<ref cat=""" & Me.CatalogProcessID & """ env=""" & Me.EnvironmentKey & """ dims=""" & Me.Dimensions & """ name=""" & System.Security.SecurityElement.Escape(Me.ReferenceName) & """  >")
             _xmlRef.AppendLine(_drilldownProfiles)
             _xmlRef.AppendLine("</ref>")
             _xmlRef.AppendLine("</refs>")
@@ -337,7 +337,9 @@ Public Class ReferenceEditor
     Private Sub chkLstDimensions_ItemCheck(sender As Object, e As ItemCheckEventArgs) Handles chkLstDimensions.ItemCheck
         If e.NewValue = CheckState.Checked Then
             Dim _ColumnInfo As ColumnInfo = CType(chkLstDimensions.Items(e.Index), ColumnInfo)
-            _selectedDimensions.Add(_ColumnInfo)
+            If _selectedDimensions.Contains(_ColumnInfo) = False Then
+                _selectedDimensions.Add(_ColumnInfo)
+            End If
         ElseIf e.NewValue = CheckState.Unchecked Then
             Dim _ColumnInfo As ColumnInfo = CType(chkLstDimensions.Items(e.Index), ColumnInfo)
             _selectedDimensions.Remove(_ColumnInfo)
