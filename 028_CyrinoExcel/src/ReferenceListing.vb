@@ -74,8 +74,8 @@ Public Class ReferenceListing
         ' AllowUserToAddRows is False, so there is no blank placeholder row with empty cells here.
         For Each row As DataGridViewRow In dgvReferences.Rows
             ' The profiles cell holds raw XML, written as the ref's child element. Cell text is
-            ' concatenated into attribute values unchanged.
-            xmlText.AppendLine("<ref cat=""" & row.Cells(1).Value.ToString & """ env=""" & row.Cells(3).Value.ToString & """ dims=""" & row.Cells(5).Value.ToString & """ name=""" & row.Cells(0).Value.ToString & """  >" & row.Cells(7).Value.ToString & "</ref>")
+            ' escaped and then concatenated into attribute values.
+            xmlText.AppendLine("<ref cat=""" & System.Security.SecurityElement.Escape(row.Cells(1).Value.ToString) & """ env=""" & System.Security.SecurityElement.Escape(row.Cells(3).Value.ToString) & """ dims=""" & System.Security.SecurityElement.Escape(row.Cells(5).Value.ToString) & """ name=""" & System.Security.SecurityElement.Escape(row.Cells(0).Value.ToString) & """  >" & row.Cells(7).Value.ToString & "</ref>")
         Next
         xmlText.AppendLine("</refs>")
         _referencesXML = xmlText.ToString
