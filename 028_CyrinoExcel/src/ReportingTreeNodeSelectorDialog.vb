@@ -20,8 +20,8 @@ Public Class ReportingTreeNodeSelectorDialog
 #Region "Event handlers"
 
     ''' <summary>
-    ''' Only a mouse click changes the result; moving the selection with the keyboard leaves both
-    ''' properties as they were.
+    ''' A mouse click updates both properties at once; on OK they are taken from the node selected
+    ''' in the tree, however it was selected.
     ''' </summary>
     Private Sub ReportingTreeView_NodeMouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeNodeMouseClickEventArgs) Handles ReportingTreeView.NodeMouseClick
         ReportingTreeNodeId = e.Node.Tag
@@ -29,6 +29,10 @@ Public Class ReportingTreeNodeSelectorDialog
     End Sub
 
     Private Sub BtnOk_Click(sender As Object, e As EventArgs) Handles BtnOk.Click
+        If ReportingTreeView.SelectedNode IsNot Nothing Then
+            ReportingTreeNodeId = ReportingTreeView.SelectedNode.Tag
+            ReportingTreeNodeText = ReportingTreeView.SelectedNode.Text
+        End If
         ' Setting DialogResult closes the modal dialog and hands this value back to ShowDialog.
         DialogResult = DialogResult.OK
     End Sub
