@@ -273,7 +273,11 @@ Public Class QuickSelectPromptDialog
                                     End If
                                     ' ProcessColumns is matched to the result columns by position,
                                     ' so both must list the same columns in the same order.
-                                    .HeaderText = GetColumnDescription(_processInfo.ProcessColumns(i))
+                                    If _processInfo Is Nothing Then
+                                        .HeaderText = _response.MetaData(i).ColumnName
+                                    Else
+                                        .HeaderText = GetColumnDescription(_processInfo.ProcessColumns(i))
+                                    End If
                                     .Name = _response.MetaData(i).ColumnName
                                     .ReadOnly = True
                                     .Resizable = DataGridViewTriState.True
@@ -372,7 +376,7 @@ Public Class QuickSelectPromptDialog
                     For Each cell As DataGridViewCell In row.Cells
                         If CheckMatch(cell.Value, txtFind.Text) Then
                             row.Selected = True
-                            dgvPrompt.CurrentCell = cell
+                            If cell.Visible Then dgvPrompt.CurrentCell = cell
                             foundOne = True
                             ' Each search starts at the top and stops at the first matching row,
                             ' so repeating the same search selects the same row.
@@ -387,7 +391,7 @@ Public Class QuickSelectPromptDialog
                     Dim cell As DataGridViewCell = row.Cells(0)
                     If CheckMatch(cell.Value, txtFind.Text) Then
                         row.Selected = True
-                        dgvPrompt.CurrentCell = cell
+                        If cell.Visible Then dgvPrompt.CurrentCell = cell
                         Exit For
                     End If
                 Next
