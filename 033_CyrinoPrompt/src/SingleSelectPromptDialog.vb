@@ -259,7 +259,7 @@ Public Class SingleSelectPromptDialog
                                     ' ProcessColumns is indexed by query position, so the process
                                     ' must list its columns in the same order as the query
                                     ' metadata.
-                                    .HeaderText = GetColumnDescription(processInfo.ProcessColumns(currentColumn))
+                                    .HeaderText = If(processInfo Is Nothing, response.MetaData.Item(currentColumn).ColumnName, GetColumnDescription(processInfo.ProcessColumns(currentColumn)))
                                     .Name = response.MetaData.Item(currentColumn).ColumnName
                                     .ReadOnly = True
                                     .Resizable = DataGridViewTriState.True
@@ -516,7 +516,7 @@ Public Class SingleSelectPromptDialog
                         Exit For
                     End If
                 Next
-                If row.Selected Then
+                If match Then
                     Exit For
                 End If
             Next
