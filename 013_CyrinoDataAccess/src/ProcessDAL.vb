@@ -21,7 +21,7 @@ Public Class ProcessDAL
     ''' Keyed by process ID from FillObjectInfo and by prompt nickname from GetPrompt, both in
     ''' the same dictionary. Entries live until Reset.
     ''' </summary>
-    Private Shared _processCache As New Dictionary(Of String, BIProcess)
+    Private Shared _processCache As New System.Collections.Concurrent.ConcurrentDictionary(Of String, BIProcess)
 
 
     Public Sub New(serviceManager As IServiceManager)
@@ -64,7 +64,7 @@ Public Class ProcessDAL
                 Dim processResponse = processClient.GetProcess(String.Empty, processId, False)
                 processEntity = processResponse.Process
                 Me.EventEntity = processResponse.EventEntity
-                _processCache.Add(processId, processEntity)
+                _processCache.TryAdd(processId, processEntity)
             Catch ex As Exception
                 MsgBox(ex.Message)
             End Try
@@ -92,7 +92,7 @@ Public Class ProcessDAL
                 processEntity = processResponse.Process
                 Me.EventEntity = processResponse.EventEntity
                 If environmentKey = String.Empty Then
-                    _processCache.Add(processId, processEntity)
+                    _processCache.TryAdd(processId, processEntity)
                 End If
             Catch ex As Exception
                 MsgBox(ex.Message)
@@ -573,7 +573,7 @@ Public Class ProcessDAL
                     Me.EventEntity = promptProcessResp.EventEntity
                 End If
                 If environmentKey = String.Empty Then
-                    _processCache.Add(promptNickname, promptProcess)
+                    _processCache.TryAdd(promptNickname, promptProcess)
                 End If
             End If
 
