@@ -99,7 +99,7 @@ Partial Public Class Functions
         Dim _catalogDictionary As List(Of CatalogInfo) = CatalogBL.Instance.GetAllObjects(String.Empty)
 
         For Each o As CatalogInfo In _catalogDictionary
-            sb.AppendLine("<process id=""" & o.CatalogProcess.ProcessID & """ cubeId=""" & o.CatalogProcess.ProcessCube.CubeID & """ cubeVersion = """ & o.CatalogProcess.ProcessCube.Version & """>" & o.CatalogProcess.ProcessName & "</process>")
+            sb.AppendLine("<process id=""" & o.CatalogProcess.ProcessID & """ cubeId=""" & o.CatalogProcess.ProcessCube.CubeID & """ cubeVersion = """ & o.CatalogProcess.ProcessCube.Version & """>" & System.Security.SecurityElement.Escape(o.CatalogProcess.ProcessName) & "</process>")
         Next
 
         sb.AppendLine("</processes>")
@@ -154,14 +154,14 @@ Partial Public Class Functions
             Dim slicesListForCube As List(Of Info.SliceControllerInfo) = _slcBL.GetAllObjectsAsList(cubeId, GartaZosConfiguration.LoginToken, False, False)
 
             For Each slice As Info.SliceControllerInfo In slicesListForCube
-                rString.AppendLine("<slice id=""" & slice.SLICEID & """ description=""" & slice.Description & """ isMainSlice=""" & slice.MainSlice & """></slice>")
+                rString.AppendLine("<slice id=""" & slice.SLICEID & """ description=""" & System.Security.SecurityElement.Escape(slice.Description) & """ isMainSlice=""" & slice.MainSlice & """></slice>")
             Next
         Else
             Dim slicesBL As New SliceBL(Session.SessionVariables.ServiceManager)
             _slicesForCube = slicesBL.GetAllSliceByCubeId(cubeId)
 
             For Each slice As ORMModels.ViewModels.SliceViewModel In _slicesForCube
-                rString.AppendLine("<slice id=""" & slice.ID & """ description=""" & slice.Description & """ isMainSlice=""" & slice.IsMainSlice & """></slice>")
+                rString.AppendLine("<slice id=""" & slice.ID & """ description=""" & System.Security.SecurityElement.Escape(slice.Description) & """ isMainSlice=""" & slice.IsMainSlice & """></slice>")
             Next
         End If
 
