@@ -637,6 +637,8 @@ Partial Public Class Functions
                         Return String.Empty
                     End If
                 Catch ex As Exception
+                    _logger.LogError(ex, "Error in DrataliaPromptQuick")
+                    MessageBox.Show(ex.Message, My.Application.Info.ProductName)
                     Return String.Empty
                 Finally
                     quickPromptDialog?.Dispose()
@@ -772,6 +774,8 @@ Partial Public Class Functions
                         Return String.Empty
                     End If
                 Catch ex As Exception
+                    _logger.LogError(ex, "Error in DrataliaPromptSingle")
+                    MessageBox.Show(ex.Message, My.Application.Info.ProductName)
                     Return String.Empty
                 Finally
                     If singlePromptDialog IsNot Nothing Then
