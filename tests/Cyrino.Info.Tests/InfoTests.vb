@@ -25,4 +25,16 @@ Public Class InfoTests
         Assert.Equal("T.A,(T.A * 2),T.B", prompt.PromptSQLSelect(False))
     End Sub
 
+    <Fact>
+    Public Sub MonthlyAndYearlyCachesMadeAfterThisPeriodsSlotExpireAtTheNextOne()
+        ' A cache made now, after the slot of the 1st at 00:00 or of 1 January at 00:00, lasts
+        ' until that slot comes round again.
+        Dim monthly As New ProcessInfo.CacheDetailsClass With {._interval = ProcessInfo.CacheIntervalType.Month, ._dayInMonth = 1, ._time = Date.MinValue}
+        Dim nextMonth As Date = Now.AddMonths(1)
+        Assert.Equal(New Date(nextMonth.Year, nextMonth.Month, 1), monthly.ExpirationDate(Now))
+
+        Dim yearly As New ProcessInfo.CacheDetailsClass With {._interval = ProcessInfo.CacheIntervalType.Year, ._date = New Date(2000, 1, 1), ._time = Date.MinValue}
+        Assert.Equal(New Date(Now.Year + 1, 1, 1), yearly.ExpirationDate(Now))
+    End Sub
+
 End Class
