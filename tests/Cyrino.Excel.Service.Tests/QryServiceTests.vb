@@ -87,4 +87,11 @@ Public Class QryServiceTests
         Assert.Equal("18", Query("S.Quantity", "sum", "R.Name", "*"))
     End Sub
 
+    <Fact>
+    Public Sub UnknownProcessOrEnvironmentGivesItsCellCode()
+        Dim message As String = Nothing
+        Assert.Equal("#Process!", _service.Query(message, "CP1", _token, "999", "ENV1", "", "S.Amount", "sum", "R.Name", 0, False, "East", False))
+        Assert.Equal("#Environment!", _service.Query(message, "CP1", _token, "101", "ENV9", "", "S.Amount", "sum", "R.Name", 0, False, "East", False))
+    End Sub
+
 End Class
