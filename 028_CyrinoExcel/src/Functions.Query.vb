@@ -460,7 +460,7 @@ Partial Public Class Functions
         ' A catalog not yet loaded is fetched through GetCatalog only to fill CatalogBL's cache;
         ' the returned object is not used. An empty ID skips the fetch.
         If Not (CatalogBL.Instance.Contains(catalogProcessId, "") = True) And (catalogProcessId <> String.Empty) Then
-            Dim dummy As CatalogInfo = GetCatalog(catalogProcessId, String.Empty)
+            GetCatalog(catalogProcessId, String.Empty)
         End If
         Return CatalogBL.Instance.Contains(catalogProcessId, "")
     End Function
