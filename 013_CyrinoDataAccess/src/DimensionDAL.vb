@@ -13,9 +13,9 @@ Public Class DimensionDAL
     ''' These caches are shared by every instance and never cleared here, so entries last for
     ''' the process and are reused whatever the loginToken is.
     ''' </summary>
-    Private Shared _cubeCache As New Dictionary(Of String, CubeInfo)
-    Private Shared _dimensionParentCache As New Dictionary(Of String, DimensionInfo)
-    Private Shared _globalDimensionParentCache As New Dictionary(Of String, GlobalDimensionInfo)
+    Private Shared _cubeCache As New System.Collections.Concurrent.ConcurrentDictionary(Of String, CubeInfo)
+    Private Shared _dimensionParentCache As New System.Collections.Concurrent.ConcurrentDictionary(Of String, DimensionInfo)
+    Private Shared _globalDimensionParentCache As New System.Collections.Concurrent.ConcurrentDictionary(Of String, GlobalDimensionInfo)
     Public Sub New(serviceManager As Dratalia.Interfaces.IServiceManager)
         MyBase.New(serviceManager)
     End Sub
@@ -52,24 +52,17 @@ Public Class DimensionDAL
         If pbIncludeDimensionParentInfo Then
             ' The key joins the parent ID and the cube ID, so parent 12 in cube SALES gives
             ' "12|SALES".
-            Dim lbParentFound As Boolean
-            Dim loCachedParent As DimensionInfo = Nothing
-            SyncLock _dimensionParentCache
-                lbParentFound = _dimensionParentCache.TryGetValue(loRet.DimensionParentID & "|" & loRet.CubeID, loCachedParent)
-            End SyncLock
-            If lbParentFound Then
-                loRet.DimensionParentInfo = loCachedParent
+            If _dimensionParentCache.ContainsKey(loRet.DimensionParentID & "|" & loRet.CubeID) Then
+                loRet.DimensionParentInfo = _dimensionParentCache(loRet.DimensionParentID & "|" & loRet.CubeID)
             Else
                 ' The parent is loaded with its own parent and global parent, so this climbs
                 ' the parent chain and caches each level. A missing parent is cached as
                 ' Nothing.
                 loRet.DimensionParentInfo = GetSingleObject(loRet.DimensionParentID, loRet.CubeID, loginToken, True, True, False)
                 Try
-                    ' Add throws if the key already exists. The error is ignored and the value
-                    ' just fetched stays on this object.
-                    SyncLock _dimensionParentCache
-                        _dimensionParentCache.Add(loRet.DimensionParentID & "|" & loRet.CubeID, loRet.DimensionParentInfo)
-                    End SyncLock
+                    ' TryAdd keeps an entry another load added first, and the value just
+                    ' fetched stays on this object.
+                    _dimensionParentCache.TryAdd(loRet.DimensionParentID & "|" & loRet.CubeID, loRet.DimensionParentInfo)
                 Catch ex As Exception
 
                 End Try
@@ -77,20 +70,13 @@ Public Class DimensionDAL
         End If
 
         If pbIncludeGlobalDimensionParentInfo Then
-            Dim lbGlobalFound As Boolean
-            Dim loCachedGlobal As GlobalDimensionInfo = Nothing
-            SyncLock _globalDimensionParentCache
-                lbGlobalFound = _globalDimensionParentCache.TryGetValue(loRet.GlobalDimensionParentID, loCachedGlobal)
-            End SyncLock
-            If lbGlobalFound Then
-                loRet.GlobalDimensionParentInfo = loCachedGlobal
+            If _globalDimensionParentCache.ContainsKey(loRet.GlobalDimensionParentID) Then
+                loRet.GlobalDimensionParentInfo = _globalDimensionParentCache(loRet.GlobalDimensionParentID)
             Else
                 Dim globalDimensionDAL As New GlobalDimensionDAL(_serviceManager)
                 loRet.GlobalDimensionParentInfo = globalDimensionDAL.GetSingleObject(loRet.GlobalDimensionParentID, loginToken)
                 Try
-                    SyncLock _globalDimensionParentCache
-                        _globalDimensionParentCache.Add(loRet.GlobalDimensionParentID, loRet.GlobalDimensionParentInfo)
-                    End SyncLock
+                    _globalDimensionParentCache.TryAdd(loRet.GlobalDimensionParentID, loRet.GlobalDimensionParentInfo)
                 Catch ex As Exception
 
                 End Try
@@ -98,21 +84,14 @@ Public Class DimensionDAL
         End If
 
         If pbIncludeCube Then
-            Dim lbCubeFound As Boolean
-            Dim loCachedCube As CubeInfo = Nothing
-            SyncLock _cubeCache
-                lbCubeFound = _cubeCache.TryGetValue(loRet.CubeID, loCachedCube)
-            End SyncLock
-            If lbCubeFound Then
-                loRet.Cube = loCachedCube
+            If _cubeCache.ContainsKey(loRet.CubeID) Then
+                loRet.Cube = _cubeCache(loRet.CubeID)
             Else
                 Dim cubeDAL As New CubeDAL(_serviceManager)
                 ' The cube comes without its dimension list.
                 loRet.Cube = cubeDAL.GetSingleObject(loRet.CubeID, loginToken)
                 Try
-                    SyncLock _cubeCache
-                        _cubeCache.Add(loRet.CubeID, loRet.Cube)
-                    End SyncLock
+                    _cubeCache.TryAdd(loRet.CubeID, loRet.Cube)
                 Catch ex As Exception
 
                 End Try

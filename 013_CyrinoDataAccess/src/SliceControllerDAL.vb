@@ -9,12 +9,12 @@ Public Class SliceControllerDAL
     ''' These caches are shared by every instance for the life of the process. This class never
     ''' removes or refreshes entries, so later loads keep reusing the first value fetched for a key.
     ''' </summary>
-    Private Shared _cubeCache As New Dictionary(Of String, CubeInfo)
+    Private Shared _cubeCache As New System.Collections.Concurrent.ConcurrentDictionary(Of String, CubeInfo)
     ''' <summary>
     ''' The key is the parent slice id and the cube id joined by "|". For example, parent 12 in cube
     ''' "C1" gives "12|C1".
     ''' </summary>
-    Private Shared _parentSliceCache As New Dictionary(Of String, SliceControllerInfo)
+    Private Shared _parentSliceCache As New System.Collections.Concurrent.ConcurrentDictionary(Of String, SliceControllerInfo)
 
 #Region "Constructors"
     Public Sub New(serviceManager As IServiceManager)
@@ -53,31 +53,27 @@ Public Class SliceControllerDAL
     Private Function FillObjectInfo(values As List(Of Object), IncludeCube As Boolean, IncludeParentSlice As Boolean, loginToken As String) As SliceControllerInfo
         Dim o As SliceControllerInfo = Me.FillObjectInfo(values)
         If IncludeCube Then
-            SyncLock _cubeCache
-                If _cubeCache.ContainsKey(o.CubeID) Then
-                    o.Cube = _cubeCache(o.CubeID)
-                Else
-                    Dim cubeDAL As CubeDAL = New CubeDAL(_serviceManager)
-                    o.Cube = cubeDAL.GetSingleObject(o.CubeID, loginToken)
-                    ' The result is cached even when it is Nothing, so a cube that was missing stays
-                    ' missing for later slices.
-                    _cubeCache.Add(o.CubeID, o.Cube)
-                End If
-            End SyncLock
+            If _cubeCache.ContainsKey(o.CubeID) Then
+                o.Cube = _cubeCache(o.CubeID)
+            Else
+                Dim cubeDAL As CubeDAL = New CubeDAL(_serviceManager)
+                o.Cube = cubeDAL.GetSingleObject(o.CubeID, loginToken)
+                ' The result is cached even when it is Nothing, so a cube that was missing stays
+                ' missing for later slices.
+                _cubeCache.TryAdd(o.CubeID, o.Cube)
+            End If
         End If
 
         If IncludeParentSlice Then
-            SyncLock _parentSliceCache
-                If _parentSliceCache.ContainsKey(o.ParentSLICEID & "|" & o.CubeID) Then
-                    o.ParentSlice = _parentSliceCache(o.ParentSLICEID & "|" & o.CubeID)
-                Else
-                    Dim sliceDAL As SliceControllerDAL = New SliceControllerDAL(_serviceManager)
-                    ' The parent is loaded with its cube but without its own parent. The lookup
-                    ' therefore stops at one level and never walks the whole chain.
-                    o.ParentSlice = sliceDAL.GetSingleObject(o.ParentSLICEID, o.CubeID, loginToken, True, False)
-                    _parentSliceCache.Add(o.ParentSLICEID & "|" & o.CubeID, o.ParentSlice)
-                End If
-            End SyncLock
+            If _parentSliceCache.ContainsKey(o.ParentSLICEID & "|" & o.CubeID) Then
+                o.ParentSlice = _parentSliceCache(o.ParentSLICEID & "|" & o.CubeID)
+            Else
+                Dim sliceDAL As SliceControllerDAL = New SliceControllerDAL(_serviceManager)
+                ' The parent is loaded with its cube but without its own parent. The lookup
+                ' therefore stops at one level and never walks the whole chain.
+                o.ParentSlice = sliceDAL.GetSingleObject(o.ParentSLICEID, o.CubeID, loginToken, True, False)
+                _parentSliceCache.TryAdd(o.ParentSLICEID & "|" & o.CubeID, o.ParentSlice)
+            End If
         End If
 
         Return o
