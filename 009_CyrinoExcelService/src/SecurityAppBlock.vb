@@ -10,6 +10,10 @@ Friend Class SecurityAppBlock
 
     Friend Function InitializeUser(userId As String) As Boolean
 
+        If _securityDisabled Then
+            Return True
+        End If
+
         Try
             Dim bl As New Security2BL(ServiceManager)
 
@@ -29,20 +33,34 @@ Friend Class SecurityAppBlock
                 _securityOfficers.Remove(userId)
                 _securityOfficers.Add(userId)
                 rwlb.ExitWriteLock()
+            Else
+                rwlb.EnterWriteLock()
+                _securityOfficers.Remove(userId)
+                rwlb.ExitWriteLock()
             End If
 
             ' Dropped rather than refilled; restrictions and display levels reload lazily on the
             ' next request for this user.
-            _sqlRestrictions.Remove(userId)
+            SyncLock _sqlRestrictions
+                _sqlRestrictions.Remove(userId)
+            End SyncLock
 
-            _processAuthLevels.Remove(userId)
+            SyncLock _processAuthLevels
+                _processAuthLevels.Remove(userId)
+            End SyncLock
 
         Catch ex As Exception
             Throw
+        Finally
+            If rwlb.IsWriteLockHeld Then rwlb.ExitWriteLock()
         End Try
 
     End Function
     Friend Function IsSecurityOfficer(userId As String) As Boolean
+            If _securityDisabled Then
+                Return True
+            End If
+
             ' The purpose of the list below is to maintain a list of "Security Officers" and avoid
             ' going to the database for subsequent requests.
             Return _securityOfficers.Contains(userId)
@@ -106,28 +124,30 @@ Friend Class SecurityAppBlock
             ' going to the database for subsequent requests.
             If _securityOfficers.Contains(userId) Then Return True
 
-            Dim authlevel As Integer
-            ' If the user exists but the process does not, dict stays set and the new level is
-            ' added to it below.
-            If _processAuthLevels.TryGetValue(userId, dict) Then
-                If dict.TryGetValue(processId, authlevel) Then
-                    ' A field is visible when the level reaches it, e.g. level 2 shows fields of
-                    ' level 1 and 2 but not 3.
-                    Return authlevel >= fieldVisibleLevel
+            SyncLock _processAuthLevels
+                Dim authlevel As Integer
+                ' If the user exists but the process does not, dict stays set and the new level is
+                ' added to it below.
+                If _processAuthLevels.TryGetValue(userId, dict) Then
+                    If dict.TryGetValue(processId, authlevel) Then
+                        ' A field is visible when the level reaches it, e.g. level 2 shows fields of
+                        ' level 1 and 2 but not 3.
+                        Return authlevel >= fieldVisibleLevel
+                    End If
                 End If
-            End If
 
-            Dim bl As New Security2BL(ServiceManager)
-            authlevel = bl.GetProcessDisplayLevel(processId)
-            If dict IsNot Nothing Then
-                dict.Add(processId, authlevel)
-            Else
-                dict = New Dictionary(Of String, Integer)
-                dict.Add(processId, authlevel)
-                _processAuthLevels.Add(userId, dict)
-            End If
+                Dim bl As New Security2BL(ServiceManager)
+                authlevel = bl.GetProcessDisplayLevel(processId)
+                If dict IsNot Nothing Then
+                    dict.Add(processId, authlevel)
+                Else
+                    dict = New Dictionary(Of String, Integer)
+                    dict.Add(processId, authlevel)
+                    _processAuthLevels.Add(userId, dict)
+                End If
 
-            Return authlevel >= fieldVisibleLevel
+                Return authlevel >= fieldVisibleLevel
+            End SyncLock
 
         Catch ex As Exception
             Throw
@@ -140,25 +160,27 @@ Friend Class SecurityAppBlock
         Dim userRestrictions As Dictionary(Of String, String) = Nothing
 
         If _securityDisabled Then
-            Return True
+            Return String.Empty
         End If
 
         Try
 
             ' Restrictions are fetched once per user and process, then served from the cache; the
             ' process id is stored as a string key.
-            If Not _sqlRestrictions.TryGetValue(userId, userRestrictions) Then
-                restriction = (New Security2BL(ServiceManager)).GetProcessSQLRestrictions(CStr(processId), userId)
-                userRestrictions = New Dictionary(Of String, String)
-                userRestrictions.Add(CStr(processId), restriction)
-                _sqlRestrictions.Add(userId, userRestrictions)
+            SyncLock _sqlRestrictions
+                If Not _sqlRestrictions.TryGetValue(userId, userRestrictions) Then
+                    restriction = (New Security2BL(ServiceManager)).GetProcessSQLRestrictions(CStr(processId), userId)
+                    userRestrictions = New Dictionary(Of String, String)
+                    userRestrictions.Add(CStr(processId), restriction)
+                    _sqlRestrictions.Add(userId, userRestrictions)
 
-            ElseIf Not userRestrictions.TryGetValue(CStr(processId), restriction) Then
-                restriction = (New Security2BL(ServiceManager)).GetProcessSQLRestrictions(CStr(processId), userId)
-                userRestrictions.Add(CStr(processId), restriction)
+                ElseIf Not userRestrictions.TryGetValue(CStr(processId), restriction) Then
+                    restriction = (New Security2BL(ServiceManager)).GetProcessSQLRestrictions(CStr(processId), userId)
+                    userRestrictions.Add(CStr(processId), restriction)
 
-            End If
-            Return restriction
+                End If
+                Return restriction
+            End SyncLock
 
         Catch ex As Exception
             Throw
