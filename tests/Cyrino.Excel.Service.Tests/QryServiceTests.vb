@@ -85,6 +85,9 @@ Public Class QryServiceTests
         Assert.Equal("#Authorization!Field", Query("S.Quantity", "sum", "R.Name", "*"))
         SignIn("officer", "Officer#2024", "U1")
         Assert.Equal("18", Query("S.Quantity", "sum", "R.Name", "*"))
+        ' Signed in again under the same id once the server no longer names it an officer.
+        SignIn("jdoe", "Plain#2024", "U1")
+        Assert.Equal("#Authorization!Field", Query("S.Quantity", "sum", "R.Name", "*"))
     End Sub
 
     <Fact>
