@@ -78,7 +78,7 @@ Public Class MultiSelectPromptDialog
         Set(ByVal value As String)
             ' Appends the split values to the current selections. Empty pieces are kept as empty
             ' values.
-            Dim vals() As String = value.Split(delim)
+            Dim vals() As String = value.Split({delim}, StringSplitOptions.None)
             For Each item In vals
                 _selections.Add(item)
             Next
@@ -241,10 +241,9 @@ Public Class MultiSelectPromptDialog
     Private Sub RetrieveDataAndConfigureColumns()
         Dim isfirstTime As Boolean = True
         Dim rowData() As [Object] = Nothing
-        ' This is the same list object as _selections, not a copy. Each matched value is removed
-        ' from it, so after loading _selections holds only values that matched no row. A value
-        ' listed twice can preselect two rows with that value.
-        Dim currentSelections As List(Of String) = _selections
+        ' A copy of _selections, so the caller's list is left as it was. Each matched value is
+        ' removed from the copy. A value listed twice can preselect two rows with that value.
+        Dim currentSelections As New List(Of String)(_selections)
         ' 31-08-2010 Issue: Prompt Dialog Column Header is not visible It is a control Bug
         ' hence implemented the customized code to populate data grid view 
         ' getting the prompt response through the Business Logic Of DataAccess
@@ -287,7 +286,7 @@ Public Class MultiSelectPromptDialog
                                     ' Header text takes ProcessColumns(i) by position. This
                                     ' assumes the process lists its columns in the same order as
                                     ' the query metadata.
-                                    .HeaderText = GetColumnDescription(info.ProcessColumns(i))
+                                    .HeaderText = If(info Is Nothing, res.MetaData.Item(i).ColumnName, GetColumnDescription(info.ProcessColumns(i)))
                                     .Name = res.MetaData.Item(i).ColumnName
                                     .ReadOnly = True
                                     .Resizable = DataGridViewTriState.True
@@ -306,13 +305,12 @@ Public Class MultiSelectPromptDialog
 
                             rowData(i) = row.Item(i)
                         Next
-                        ' Preselection compares against the first column. An empty first cell
-                        ' matches BlankIndicator, which mirrors how the OK button encodes blank
-                        ' ids.
-                        If currentSelections.Count > 0 AndAlso rowData(0).ToString.Length > 0 AndAlso currentSelections.Contains(rowData(0).ToString) Then
+                        ' Preselection compares against the id column. An empty id cell matches
+                        ' BlankIndicator, which mirrors how the OK button encodes blank ids.
+                        If currentSelections.Count > 0 AndAlso rowData(_idColumn).ToString.Length > 0 AndAlso currentSelections.Contains(rowData(_idColumn).ToString) Then
                             dgvSelected.Rows.Add(rowData)
-                            currentSelections.RemoveAt(currentSelections.IndexOf(rowData(0).ToString))
-                        ElseIf currentSelections.Count > 0 AndAlso rowData(0).ToString.Length = 0 AndAlso currentSelections.Contains(Cyrino.Basics.Constants.BlankIndicator) Then
+                            currentSelections.RemoveAt(currentSelections.IndexOf(rowData(_idColumn).ToString))
+                        ElseIf currentSelections.Count > 0 AndAlso rowData(_idColumn).ToString.Length = 0 AndAlso currentSelections.Contains(Cyrino.Basics.Constants.BlankIndicator) Then
                             dgvSelected.Rows.Add(rowData)
                             currentSelections.RemoveAt(currentSelections.IndexOf(Cyrino.Basics.Constants.BlankIndicator))
                         Else
@@ -372,10 +370,10 @@ Public Class MultiSelectPromptDialog
                 If isfirstTime Then
                     isfirstTime = False
                 Else
-                    If currentSelections.Count > 0 AndAlso rowData(0).ToString.Length > 0 AndAlso currentSelections.Contains(rowData(0).ToString) Then
+                    If currentSelections.Count > 0 AndAlso rowData(_idColumn).ToString.Length > 0 AndAlso currentSelections.Contains(rowData(_idColumn).ToString) Then
                         dgvSelected.Rows.Add(rowData)
-                        currentSelections.RemoveAt(currentSelections.IndexOf(rowData(0).ToString))
-                    ElseIf currentSelections.Count > 0 AndAlso rowData(0).ToString.Length = 0 AndAlso currentSelections.Contains(Cyrino.Basics.Constants.BlankIndicator) Then
+                        currentSelections.RemoveAt(currentSelections.IndexOf(rowData(_idColumn).ToString))
+                    ElseIf currentSelections.Count > 0 AndAlso rowData(_idColumn).ToString.Length = 0 AndAlso currentSelections.Contains(Cyrino.Basics.Constants.BlankIndicator) Then
                         dgvSelected.Rows.Add(rowData)
                         currentSelections.RemoveAt(currentSelections.IndexOf(Cyrino.Basics.Constants.BlankIndicator))
                     Else
