@@ -47,4 +47,19 @@ Public Class PromptDialogTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub ListDialogPreselectsByItsIdColumnAndKeepsTheSelectionsWhenCancelled()
+        Using dialog As New MultiSelectPromptDialog With {.PromptList = "Name,Code;Alpha,A;Beta,B;Gamma,C", .IdColumn = 1}
+            dialog.SelectionsDelimited(", ") = "A, C"
+            Dim selected As String() = Nothing
+            AddHandler dialog.Shown, Sub()
+                                         selected = Find(Of DataGridView)(dialog, "dgvSelected").Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(1).Value)).ToArray()
+                                         Find(Of Button)(dialog, "btnCancel").PerformClick()
+                                     End Sub
+            Assert.Equal(DialogResult.Cancel, dialog.ShowDialog())
+            Assert.Equal({"A", "C"}, selected)
+            Assert.Equal("A, C", dialog.SelectionsDelimited(", "))
+        End Using
+    End Sub
+
 End Class
