@@ -683,7 +683,9 @@ Partial Public Class Functions
     ''' </summary>
     Private Function IsFieldAvailableToUser(processID As String, fieldVisibleLevel As Integer, ByRef errorMessage As String) As String
         Try
-            Return String.Empty
+            If _isSecurityOfficer OrElse New Security2BL(SessionVariables.ServiceManager).GetProcessDisplayLevel(processID) >= fieldVisibleLevel Then
+                Return String.Empty
+            End If
         Catch ex As Exception
             errorMessage = SharedResourceManager.GetString("MSG_ERR_DESCRIPTION", "", "", CStr(False), "IsFieldAvailableToUser; " & ex.Message)
             _logger.LogError(ex, "Error in IsFieldAvailableToUser: ")
