@@ -217,8 +217,9 @@ Partial Public Class Functions
                                 Dim hyperlinkUrl As String = hyperLink.Value.Item2
                                 If String.IsNullOrEmpty(hyperlinkText) Then hyperlinkText = SharedResourceManager.GetString("STR_DETAILS")
 
-                                'Escape double quotes in text to avoid Excel formula errors
+                                'Escape double quotes in text and url to avoid Excel formula errors
                                 hyperlinkText = hyperlinkText.Replace("""", """""")
+                                hyperlinkUrl = hyperlinkUrl.Replace("""", """""")
 
                                 fields(i).Value = "=HYPERLINK(""" & hyperlinkUrl & """,""" & hyperlinkText & """)"
                             End If
@@ -445,10 +446,9 @@ Partial Public Class Functions
                     End If
                 End If
 
-                ' The cap applies only when MaximumRecords is nonzero and below the requested
-                ' count. When topX is missing or not a number the request is -1, so this check
-                ' does not cap it.
-                If processInfo.Performance IsNot Nothing AndAlso processInfo.Performance.MaximumRecords < numberOfRowsToFetch AndAlso processInfo.Performance.MaximumRecords <> 0 Then
+                ' The cap applies when MaximumRecords is nonzero and below the requested count,
+                ' or when topX is missing or not a number, which requests every row (-1).
+                If processInfo.Performance IsNot Nothing AndAlso (numberOfRowsToFetch < 0 OrElse processInfo.Performance.MaximumRecords < numberOfRowsToFetch) AndAlso processInfo.Performance.MaximumRecords <> 0 Then
                     numberOfRowsToFetch = processInfo.Performance.MaximumRecords
                 End If
                 Dim currentDimensionsValue As Dictionary(Of String, ExcelFormulaParamInfo) = New Dictionary(Of String, ExcelFormulaParamInfo)
