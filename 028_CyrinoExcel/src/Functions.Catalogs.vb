@@ -286,7 +286,7 @@ Partial Public Class Functions
 
                 Dim type As String
                 ' Nothing is listed when there are no views or no app links have been loaded.
-                If (views IsNot Nothing And views.Count <> 0) AndAlso (_appLinksList IsNot Nothing) Then
+                If (views IsNot Nothing AndAlso views.Count <> 0) AndAlso (_appLinksList IsNot Nothing) Then
 
                     For Each view As BICoreModels.BusinessEntities.ViewEntity In views
                         ' With dataEntryOnly set, only views editable in the worksheet are listed.
@@ -418,7 +418,7 @@ Partial Public Class Functions
                 ' the last "!@!" separator. For example, list "A.x,B.%ReportingTreeNode%" with
                 ' values "10!@!North" gives prefix "North", list "A.x" and values "10".
                 If dimensionList.Contains("%ReportingTreeNode%") = True Then
-                    prefix = dimensionsValue.Substring(dimensionsValue.LastIndexOf("!@!") + 3)
+                    prefix = If(dimensionsValue.Contains("!@!"), dimensionsValue.Substring(dimensionsValue.LastIndexOf("!@!") + 3), dimensionsValue)
                     ' When the tree node was the only value, both lists are cleared so that no
                     ' ordinary dimension filter is built.
                     If dimensionsValue.Contains("!@!") = False Then
@@ -559,10 +559,10 @@ Partial Public Class Functions
                     ' The combined WHERE text is handed to the resolver, which builds the final
                     ' SQL for the process and environment.
                     sql = ProcessBLInstance.GetProcessSqlStringResolved(GartaZosConfiguration.LoginToken, catalogProcessId, environmentKey, SQLwhere.ToString)
-                    ' For MySQL data sources, every comma in the resolved SQL gets a trailing
-                    ' space.
+                    ' For MySQL data sources, every comma in the resolved SQL outside quoted
+                    ' literals gets a trailing space.
                     If dataSource.DataSourceType = BICoreModels.DataSourceType.MySQL Then
-                        sql = sql.Replace(",", ", ")
+                        sql = System.Text.RegularExpressions.Regex.Replace(sql, ",(?=(?:[^']*'[^']*')*[^']*$)", ", ")
                     End If
                     Return sql
                 Else
