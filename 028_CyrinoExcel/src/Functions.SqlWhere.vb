@@ -113,8 +113,8 @@ Partial Public Class Functions
     ''' <summary>
     ''' For non-spreadsheet sources, spaces become underscores and accents are removed. FormD splits
     ''' each letter from its marks, the NonSpacingMark characters are dropped, and FormC recomposes
-    ''' the rest. Example: "Année fiscale" gives "Annee_fiscale". For SpreadSheet sources the
-    ''' builder stays empty, so the result is an empty string.
+    ''' the rest. Example: "Année fiscale" gives "Annee_fiscale". SpreadSheet sources keep the
+    ''' value as it is.
     ''' </summary>
     Private Function FormatHeader(value As String, dataSourceType As BICoreModels.DataSourceType) As String
         Dim sb As New System.Text.StringBuilder()
@@ -127,6 +127,8 @@ Partial Public Class Functions
                     sb.Append(c)
                 End If
             Next i
+        Else
+            sb.Append(value)
         End If
 
         Return sb.ToString().Normalize(System.Text.NormalizationForm.FormC)
