@@ -32,10 +32,10 @@ Public Class AddInFixture
     ''' <summary>
     ''' Opens a session at the server's login and hands its token to the add-in, as a host does.
     ''' </summary>
-    Public Function SignIn() As Boolean
+    Public Function SignIn(Optional user As String = "officer", Optional password As String = "Officer#2024") As Boolean
         GartaZosConfiguration.SetWebServerUrl(WebServerUrl)
-        Dim response = New DrataliaExcelAuthClient().AuthenticateWithRememberMe(New ConnectForExcelWithRememberMeRequest With {.CpPath = "DEMO", .User = "officer", .Password = "Officer#2024"})
-        Return AddIn.AuthenticateWithToken("officer", response.AccessKey, "12345", "DEMO", WebServerUrl)
+        Dim response = New DrataliaExcelAuthClient().AuthenticateWithRememberMe(New ConnectForExcelWithRememberMeRequest With {.CpPath = "DEMO", .User = user, .Password = password})
+        Return AddIn.AuthenticateWithToken(user, response.AccessKey, "12345", "DEMO", WebServerUrl)
     End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose
@@ -225,6 +225,18 @@ Public Class ExcelAddInTests
         Dim quick = _addIn.DrataliaPromptQuick("ENV1", "101", "Regions", "", "R.Name", "", True, lookIn)
         ThrowDialogFailure()
         Assert.Equal("E", quick)
+
+        ' Quantity is visible from level 5 and jdoe displays up to 3, so its prompt is refused.
+        Assert.True(_host.SignIn("jdoe", "Plain#2024"))
+        Dim refusal As String = Nothing
+        Answer("fMessageBox",
+            Sub(f)
+                refusal = String.Join(" ", Descendants(f).Select(Function(c) c.Text))
+                Find(Of Panel)(f, "pnlButtons").Controls.Cast(Of Button)().First(Function(b) b.Text = "OK").PerformClick()
+            End Sub)
+        Assert.Equal("", _addIn.DrataliaPromptMulti("ENV1", "101", "Quantity", "", "S.Quantity", "", True))
+        ThrowDialogFailure()
+        Assert.Contains("authoriz", refusal, StringComparison.OrdinalIgnoreCase)
     End Sub
 
     <Fact>
@@ -447,6 +459,8 @@ Public Class ExcelAddInTests
                      _addIn.GetProcessSQLWhere("ENV2", "102", "", "B.Account", "6000"))
         Assert.EndsWith("where ([S].[Year] <= 2024 AND ([R].[Name] = 'East'))", _addIn.GetProcessSQLWhere("ENV1", "101", "1", "R.Name", "East"))
         Assert.EndsWith("where (([R].[Name] = 'East'))", _addIn.GetProcessSQLWhere("ENV1", "101", "1", "R.Name", "East", False))
+        ' A reporting-tree node given alone: node N3 filters West.
+        Assert.EndsWith("(([R].[Name] = 'West')))", _addIn.GetProcessSQLWhere("ENV1", "101", "", "%ReportingTreeNode%", "N3"))
     End Sub
 
     <Fact>
