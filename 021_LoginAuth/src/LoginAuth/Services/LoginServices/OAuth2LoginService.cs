@@ -58,7 +58,7 @@ namespace LoginAuth.Services.LoginServices
                     ServiceId = baseProviderConfig.Id
                 };
             }
-            catch (Exception ex)
+            catch (Exception)
             {
 
                 if (authListenerContext != null)
@@ -67,7 +67,7 @@ namespace LoginAuth.Services.LoginServices
                     AuthListener.SendResponseToBrowser(authListenerContext);
                 }
 
-                throw ex;
+                throw;
             }
         }
 

@@ -71,7 +71,7 @@ namespace LoginAuth.Services.LoginServices
                     ServiceId = baseProviderConfig.Id
                 };
             }
-            catch (Exception ex)
+            catch (Exception)
             {
 
                 if (authListenerContext != null)
@@ -80,7 +80,7 @@ namespace LoginAuth.Services.LoginServices
                     AuthListener.SendResponseToBrowser(authListenerContext);
                 }
 
-                throw ex;
+                throw;
             }
         }
 
