@@ -252,9 +252,8 @@ namespace Shared.Objects
                 throw new ArgumentNullException(nameof(s));
             }
 
-            // The result counts characters removed, not matches. For example, "aXXbXX" with "XX"
-            // gives 4, not 2. Divide by search.Length to get the count.
-            return (s.Length - s.Replace(search, string.Empty).Length);
+            // Characters removed, divided by the search length: "aXXbXX" with "XX" gives 2.
+            return (s.Length - s.Replace(search, string.Empty).Length) / search.Length;
         }
 
         public static int TryParseStringToInt(this string stringToConvert, int defaultValue)
