@@ -62,7 +62,7 @@ namespace Shared.Objects
     public static async Task<T> RetryOnReturnedValueAsync<T>(Func<Task<T>> action, TimeSpan retryWait, int retryCount = 3, bool increaseRetryWait = false, Func<T, bool> exceptionPredicate = default, ILogger logger = default, CancellationToken cancellationToken = default)
     {
       // Despite its name, the predicate here looks at returned values: a result it matches counts
-      // as bad and is retried; null makes every result bad.
+      // as bad and is retried; null makes no result bad.
       var (retry, ctx) = GetRetryOnReturnedValuePolicyAndContext(retryWait, retryCount, increaseRetryWait, exceptionPredicate, logger, cancellationToken);
 
       var result = await retry.ExecuteAndCaptureAsync((Context ctx, CancellationToken ct) =>
@@ -179,7 +179,7 @@ namespace Shared.Objects
       cancellationToken.ThrowIfCancellationRequested();
       // Define our waitAndRetry policy: retry n times, optionally with a linearly growing wait, in case of a bad result.
       var retry = Policy
-        .HandleResult<T>(ex => exceptionPredicate == null || exceptionPredicate(ex))
+        .HandleResult<T>(ex => exceptionPredicate != null && exceptionPredicate(ex))
         .WaitAndRetryAsync(
           retryCount,
           retryAttempt => increaseRetryWait ? TimeSpan.FromSeconds(retryAttempt * retryWait.TotalSeconds) : retryWait,
@@ -203,7 +203,7 @@ namespace Shared.Objects
       cancellationToken.ThrowIfCancellationRequested();
       // Define our waitAndRetry policy: retry forever, optionally with a linearly growing wait, in case of a bad result.
       var retry = Policy
-        .HandleResult<T>(ex => exceptionPredicate == null || exceptionPredicate(ex))
+        .HandleResult<T>(ex => exceptionPredicate != null && exceptionPredicate(ex))
         .WaitAndRetryForeverAsync(
           retryAttempt => increaseRetryWait ? TimeSpan.FromSeconds(retryAttempt * retryWait.TotalSeconds) : retryWait,
           (exception, retryCount, timespan) =>
