@@ -341,34 +341,34 @@ namespace Cyrino.Info.Helper
                     case DataSourceType.AZURE_SQL_DATA_WAREHOUSE:
                     case DataSourceType.ACCESS:
                         result.Append(sourceField);
-                        result.Append(" as [" + column.ColumnName.Replace("'", "''") + "]");
+                        result.Append(" as [" + column.ColumnName + "]");
                         break;
                     case DataSourceType.MYSQL:
                         result.Append(sourceField);
-                        result.Append(" as `" + column.ColumnName.Replace("'", "''") + "`");
+                        result.Append(" as `" + column.ColumnName + "`");
                         break;
                     case DataSourceType.ISERIES:
                     case DataSourceType.ODBC_POSTGRESQL:
                     case DataSourceType.ODBCSQLSERVER:
                         result.Append(sourceField);
-                        result.Append(" as \"" + column.ColumnName.Replace("'", "''") + "\"");
+                        result.Append(" as \"" + column.ColumnName + "\"");
                         break;
                     case DataSourceType.ORACLE:
                         result.Append(sourceField);
                         // Oracle alias is limited to 30 characters with spaces replaced, matching
                         // GetColumnDescription.
-                        result.Append(" \"" + (column.ColumnName.Replace("'", "''").Substring(0, System.Math.Min(30, column.ColumnName.Length)).Replace(" ", "_")) + "\"");
+                        result.Append(" \"" + (column.ColumnName.Substring(0, System.Math.Min(30, column.ColumnName.Length)).Replace(" ", "_")) + "\"");
                         break;
                     case DataSourceType.OLEDB:
                         result.Append(sourceField);
                         string startDelimiter = string.Empty;
                         string endDelimiter = string.Empty;
                         GetOledbDelimiters(dataSource.FieldDelimiter, out startDelimiter, out endDelimiter);
-                        result.Append(" as " + startDelimiter + column.ColumnName.Replace("'", "''") + endDelimiter);
+                        result.Append(" as " + startDelimiter + column.ColumnName + endDelimiter);
                         break;
                     default:
                         result.Append(sourceField);
-                        result.Append(" \"" + column.ColumnName.Replace("'", "''") + "\"");
+                        result.Append(" \"" + column.ColumnName + "\"");
                         break;
                 }
 
