@@ -51,7 +51,7 @@ namespace BICoreModels.BusinessEntities
             }
         }
         /// <summary>
-        /// Field 2 of DecryptedPassword, so a non-empty value must have at least three fields. For
+        /// Field 2 of DecryptedPassword, empty when it has fewer than three fields. For
         /// example, "pw|x|C:\\img" gives "C:\\img".
         /// </summary>
         public string Path
@@ -59,7 +59,7 @@ namespace BICoreModels.BusinessEntities
             get
             {
                 var path = string.Empty;
-                if (!string.IsNullOrEmpty(DecryptedPassword))
+                if (!string.IsNullOrEmpty(DecryptedPassword) && DecryptedPassword.Split(_separator).Length > 2)
                 {
                     path = DecryptedPassword.Split(_separator)[2];
                 }
