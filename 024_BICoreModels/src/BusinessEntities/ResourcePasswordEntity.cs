@@ -59,9 +59,10 @@ namespace BICoreModels.BusinessEntities
             get
             {
                 var path = string.Empty;
-                if (!string.IsNullOrEmpty(DecryptedPassword) && DecryptedPassword.Split(_separator).Length > 2)
+                if (!string.IsNullOrEmpty(DecryptedPassword))
                 {
-                    path = DecryptedPassword.Split(_separator)[2];
+                    var fields = DecryptedPassword.Split(_separator);
+                    path = fields.Length > 2 ? fields[2] : string.Empty;
                 }
                 return path;
             }
