@@ -90,6 +90,10 @@ Friend Class SecurityAppBlock
     ''' After this, process checks need InitializeUser again before they can succeed.
     ''' </summary>
     Public Function ResetSecurityCache() As Boolean
+        If _securityDisabled Then
+            Return True
+        End If
+
         _availableProcessesForUsers.Clear()
         _securityOfficers.Clear()
 
@@ -100,11 +104,13 @@ Friend Class SecurityAppBlock
     End Function
     Public Function ResetSecurityCache(userId As String) As Boolean
 
-        _availableProcessesForUsers.Remove(userId)
-        _securityOfficers.Remove(userId)
+        If Not _securityDisabled Then
+            _availableProcessesForUsers.Remove(userId)
+            _securityOfficers.Remove(userId)
 
-        _sqlRestrictions.Remove(userId)
-        _processAuthLevels.Remove(userId)
+            _sqlRestrictions.Remove(userId)
+            _processAuthLevels.Remove(userId)
+        End If
 
         Dim bl As New CentralPointBL(ServiceManager)
         bl.SetCredentialKeepMe(String.Empty, String.Empty, String.Empty, String.Empty)
